@@ -1,0 +1,7 @@
+namespace IxvoLor
+{
+    public static class CloverConstant
+    {
+        public const string PrepaidProductHeader = "#PPMini#";
+    }
+}

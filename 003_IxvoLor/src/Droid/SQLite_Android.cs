@@ -1,0 +1,25 @@
+using System;
+using System.IO;
+using Prepaid;
+using SQLite;
+using Xamarin.Forms;
+
+namespace IxvoLor.Droid
+{
+    public class SQLite_Android : ISQLite
+    {
+        public SQLite_Android()
+        {
+        }
+
+        public SQLiteConnection GetConnection()
+        {
+			string documentsPath = System.Environment.GetFolderPath(System.Environment.SpecialFolder.Personal); // Documents folder
+			
+			var path = Path.Combine(documentsPath, Database.DatabaseName);
+            // Each call opens a new connection on the shared database file; with NoMutex the
+            // caller must not use one connection from several threads at once.
+            return new SQLiteConnection(path, SQLiteOpenFlags.ReadWrite | SQLiteOpenFlags.Create | SQLiteOpenFlags.NoMutex | SQLiteOpenFlags.SharedCache | SQLiteOpenFlags.ProtectionNone, true);
+        }
+    }
+}

@@ -1,0 +1,7 @@
+namespace IxvoLor
+{
+    public interface IAppManager
+	{
+		bool IsPackageInstalled(string packageName);
+	}
+}

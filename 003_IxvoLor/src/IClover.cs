@@ -1,0 +1,8 @@
+namespace IxvoLor
+{
+    public interface IClover
+    {
+        bool IsRunningClover();
+        bool IsCloverStation();
+    }
+}

@@ -1,0 +1,9 @@
+namespace IxvoLor
+{
+    public interface IDeviceIdentifier
+    {
+        string GetDeviceIdentifier();
+        string GetApplicationVersion();
+        string GetApplicationIdentifier();
+    }
+}

@@ -1,0 +1,7 @@
+namespace IxvoLor
+{
+    public interface IOrderPlacement
+    {
+        bool IsPlacingOrder();
+    }
+}

@@ -1,0 +1,7 @@
+namespace IxvoLor
+{
+    public interface IPpmDependecyService
+    {
+        T Get<T>() where T : class;
+    }
+}

@@ -1,0 +1,9 @@
+using Xamarin.Forms;
+
+namespace IxvoLor
+{
+    public class LongLabel : Label
+    {
+        public LongLabel() { }
+    }
+} 

@@ -1,0 +1,9 @@
+namespace IxvoLor
+{
+    public class PasswordRequest
+    {
+        public string SerialNumber { get; set; }
+
+        public string MerchantPassword { get; set; }
+    }
+}
