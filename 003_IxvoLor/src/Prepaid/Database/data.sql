@@ -64,6 +64,8 @@ INSERT INTO PayDetail VALUES
 
 INSERT INTO VendorGroup VALUES (1, 'ผู้ค้าส่ง', 0), (2, 'ผู้ผลิต', 0), (3, 'เลิกใช้', 1);
 INSERT INTO Vendors VALUES (1, 1, 'บริษัท สยามเทรด จำกัด'), (2, 1, 'ร้านสมบูรณ์'), (3, 2, 'Acme Cards Co.');
+-- One ProductLevel row and one Property row: the vendor reports list ProductLevel pd and Property pt
+-- in FROM without joining them, so each further row would multiply their sums.
 INSERT INTO ProductLevel VALUES (1, 'บัตรเติมเงิน', 1);
 INSERT INTO DocumentType VALUES (1, 1, 'PO'), (2, 1, 'RR');
 INSERT INTO Property VALUES (1);
