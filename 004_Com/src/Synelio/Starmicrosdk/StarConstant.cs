@@ -100,7 +100,7 @@ namespace Com.Synelio.Starmicrosdk {
 
 		// Metadata.xml XPath constructor reference: path="/api/package[@name='com.synelio.starmicrosdk']/class[@name='StarConstant']/constructor[@name='StarConstant' and count(parameter)=0]"
 		[Register (".ctor", "()V", "")]
-		public StarConstant () : base (IntPtr.Zero, JniHandleOwnership.DoNotTransfer)
+		public unsafe StarConstant () : base (IntPtr.Zero, JniHandleOwnership.DoNotTransfer)
 		{
 			// A non-zero handle here means the runtime is already activating this peer for an
 			// existing Java object, so creating a second Java instance would orphan one of them.
@@ -109,7 +109,7 @@ namespace Com.Synelio.Starmicrosdk {
 				return;
 
 			try {
-				var __args = new JniArgumentValue [0];
+				JniArgumentValue* __args = null;
 				// GetType() rather than typeof(StarConstant) lets a managed subclass have its own
 				// Java class instantiated. Only the object is allocated at this step; the Java
 				// constructor runs in FinishCreateInstance.
