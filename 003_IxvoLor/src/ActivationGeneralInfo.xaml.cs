@@ -1,5 +1,4 @@
 using Acr.UserDialogs;
-using IxvoLor.Library;
 using IxvoLor.Pages.Prepaid;
 using System.Collections.Generic;
 using System.Linq;
@@ -303,7 +302,7 @@ namespace IxvoLor
         {
             base.OnAppearing();
             activationHeader.AddPortInSection();
-            activationHeader.BuildStepsControl(Library.EActivationStep.GeneralInfo);
+            activationHeader.BuildStepsControl(EActivationStep.GeneralInfo);
         }
 
         protected override void OnSizeAllocated(double width, double height)

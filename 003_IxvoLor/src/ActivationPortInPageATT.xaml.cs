@@ -1,7 +1,3 @@
-using IxvoLor.Helpers;
-using IxvoLor.Pages.Devices.Global;
-using IxvoLor.Pages.Devices.Global.Services;
-using IxvoLor.Printing;
 using System;
 using System.Collections.Generic;
 using System.Linq;
@@ -478,7 +474,7 @@ namespace IxvoLor
                 gridMainFrame.ColumnDefinitions.Add(new ColumnDefinition { Width = new GridLength(100, GridUnitType.Star) });
                 gridMainFrame.RowDefinitions.Add(new RowDefinition { Height = new GridLength(65, GridUnitType.Star) });
                 gridMainFrame.RowDefinitions.Add(new RowDefinition { Height = new GridLength(35, GridUnitType.Star) });
-                keyboard.Orientation = Pages.Devices.Global.Services.Orientation.Portrait;
+                keyboard.Orientation = Orientation.Portrait;
                 Grid.SetColumn(keyboard, 0);
                 Grid.SetRow(keyboard, 1);
                 return;
@@ -486,7 +482,7 @@ namespace IxvoLor
             gridMainFrame.ColumnDefinitions.Add(new ColumnDefinition { Width = new GridLength(60, GridUnitType.Star) });
             gridMainFrame.ColumnDefinitions.Add(new ColumnDefinition { Width = new GridLength(40, GridUnitType.Star) });
             gridMainFrame.RowDefinitions.Add(new RowDefinition { Height = new GridLength(100, GridUnitType.Star) });
-            keyboard.Orientation = Pages.Devices.Global.Services.Orientation.Lanscape;
+            keyboard.Orientation = Orientation.Lanscape;
             Grid.SetColumn(keyboard, 1);
             Grid.SetRow(keyboard, 0);
 

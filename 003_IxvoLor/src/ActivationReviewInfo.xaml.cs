@@ -1,5 +1,4 @@
 using System;
-using IxvoLor.Font;
 using IxvoLor.Pages.Prepaid;
 using Xamarin.Forms;
 

@@ -1,6 +1,4 @@
-using IxvoLor.Pages.Activation.TFC;
 using IxvoLor.Pages.Prepaid;
-using IxvoLor.Pages.Root;
 using System;
 using Xamarin.Forms;
 

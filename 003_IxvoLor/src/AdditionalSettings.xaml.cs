@@ -1,7 +1,6 @@
 using System.Threading.Tasks;
 using Acr.UserDialogs;
 using IxvoLor.Interfaces;
-using IxvoLor.Models;
 using IxvoLor.Resx;
 using Xamarin.Forms;
 using Xamarin.Forms.Xaml;
@@ -169,7 +168,7 @@ namespace IxvoLor
 				App.Initializer.Merchant.E911 = amount;
 				App.Initializer.Merchant.E911AmountType = type;
 				App.Initializer.Database.SaveMerchantDetails(App.Initializer.Merchant);
-			}, App.Initializer.Merchant.E911AmountType, App.Initializer.Merchant.E911, "E911 tax", isE911: true);
+			}, App.Initializer.Merchant.E911AmountType, App.Initializer.Merchant.E911, "E911 tax", showAmountTypes: true);
 		}
 
 		public async void DemoModeSwitch(object sender, ToggledEventArgs e) {
@@ -186,7 +185,7 @@ namespace IxvoLor
 
 		public async void DemoModeWitInternetSwitch (object sender, ToggledEventArgs e) {
 			var _switch = sender as Switch;
-			EToggleDemoMode status = e.Value ? EToggleDemoMode.Activate : EToggleDemoMode.Desactivate;
+			EToggleDemoMode status = e.Value ? EToggleDemoMode.Activate : EToggleDemoMode.Unactivate;
 			if (!ActivatedDemoModeWithInternet && e.Value) {
 				if (await UserDialogs.Instance.ConfirmAsync("Are you sure you want activate this configuration? All interaction with the app will be completely false. You are fully responsible for how you use this application under this configuration.", "Enter on DemoMode")) {
 					ActivatedDemoModeWithInternet = _switch.IsToggled = await ToggleDemoModeWithInternet(status);

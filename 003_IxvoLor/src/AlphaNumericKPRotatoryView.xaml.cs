@@ -7,9 +7,6 @@ using static Xamarin.Forms.DependencyService;
 
 namespace IxvoLor
 {
-	public enum KeyboardFace { Numeric, Alpha }
-	public enum Orientation { Landscape, Portrait }
-	public enum LetterCase { Lowercase, Uppercase }
 
 	public partial class AlphaNumericKPRotatoryView : ContentView
 	{
@@ -249,7 +246,7 @@ namespace IxvoLor
 		}
 		private string[] GetCharacters(KeyboardFace face, Orientation orientation)
 		{
-			if(orientation == Orientation.Landscape)
+			if(orientation == Orientation.Lanscape)
 			{
 				return (face == KeyboardFace.Alpha) ? alphaKeyPadLetters : numericKeyPadLetters;
 			}
@@ -260,7 +257,7 @@ namespace IxvoLor
 		}
 		private Tuple<int,int> GetDimmensions(KeyboardFace face, Orientation orientation)
 		{
-			if(orientation == Orientation.Landscape)
+			if(orientation == Orientation.Lanscape)
 			{
 				return (face == KeyboardFace.Alpha) ? alphaDimenssion : numericDimenssion;
 			}

@@ -1,5 +1,4 @@
 using System.Globalization;
-using IxvoLor.Helpers;
 using IxvoLor.Interfaces;
 using System.Collections.Generic;
 using Xamarin.Forms;

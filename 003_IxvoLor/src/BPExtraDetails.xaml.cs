@@ -1,5 +1,4 @@
 using Acr.UserDialogs;
-using IxvoLor.Modules;
 using System;
 using System.Collections.Generic;
 using System.Linq;

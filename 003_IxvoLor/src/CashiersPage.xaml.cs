@@ -32,6 +32,39 @@ namespace IxvoLor
 		public System.Windows.Input.ICommand DeleteCharCommand { get; protected set; }
 
         /// <summary>
+        /// Starts on the number step, with the list of the cashiers already saved.
+        /// </summary>
+        public CashiersPage(Database database)
+        {
+            InitializeComponent();
+
+            _database = database;
+            CashierData = new List<string> { "", "" };
+            CreateStyles();
+            CreateKeyboardCommands();
+
+            // The titles line up with the number and name columns of the rows CreateGrid builds.
+            Grid header = new Grid
+            {
+                Padding = new Thickness(5),
+                ColumnDefinitions =
+                {
+                    new ColumnDefinition { Width = new GridLength(2, GridUnitType.Star) },
+                    new ColumnDefinition { Width = new GridLength(8, GridUnitType.Star) }
+                }
+            };
+            header.Children.Add(new Label { Text = "Number", Style = (Style)Resources["LabelTitleStyle"] }, 0, 0);
+            header.Children.Add(new Label { Text = "Name", Style = (Style)Resources["LabelTitleStyle"] }, 1, 0);
+            _headerView = header;
+
+            ModifyPageDetails(true);
+            InitializeCashierData();
+
+            BindingContext = this;
+            App.Initializer.MainNavigation.PushTimeout(this);
+        }
+
+        /// <summary>
         /// true resets to the number step and clears both entries. false moves to the name step and
         /// keeps the typed number, which OnNextClicked saves along with the name.
         /// </summary>
@@ -147,8 +180,8 @@ namespace IxvoLor
                     new Setter { Property = Label.FontSizeProperty, Value = DependencyService.Get<IFontSize>().GetPlusSize() },
                     new Setter { Property = Label.TextColorProperty, Value = Color.Black },
                     new Setter { Property = BackgroundColorProperty, Value = Color.Transparent},
-                    new Setter { Property = VerticalOptionsProperty, Value = LayoutOptions.Center },
-                    new Setter { Property = HorizontalOptionsProperty, Value = LayoutOptions.Start }
+                    new Setter { Property = View.VerticalOptionsProperty, Value = LayoutOptions.Center },
+                    new Setter { Property = View.HorizontalOptionsProperty, Value = LayoutOptions.Start }
                 }
             };
 
@@ -159,8 +192,8 @@ namespace IxvoLor
                     new Setter { Property = Label.FontSizeProperty, Value = DependencyService.Get<IFontSize>().GetMediumSize() },
                     new Setter { Property = Label.TextColorProperty, Value = Color.Black },
                     new Setter { Property = BackgroundColorProperty, Value = Color.Transparent},
-                    new Setter { Property = VerticalOptionsProperty, Value = LayoutOptions.Center },
-                    new Setter { Property = HorizontalOptionsProperty, Value = LayoutOptions.Start }
+                    new Setter { Property = View.VerticalOptionsProperty, Value = LayoutOptions.Center },
+                    new Setter { Property = View.HorizontalOptionsProperty, Value = LayoutOptions.Start }
                 }
             };
 
@@ -173,8 +206,8 @@ namespace IxvoLor
                     new Setter{ Property = BackgroundColorProperty, Value=Color.Transparent},
                     new Setter{ Property = Button.BorderWidthProperty, Value=1},
                     new Setter{ Property = Button.BorderRadiusProperty, Value=1},
-                    new Setter{ Property = VerticalOptionsProperty,  Value=LayoutOptions.Center},
-                    new Setter{ Property = HorizontalOptionsProperty, Value=LayoutOptions.End}
+                    new Setter{ Property = View.VerticalOptionsProperty,  Value=LayoutOptions.Center},
+                    new Setter{ Property = View.HorizontalOptionsProperty, Value=LayoutOptions.End}
                 }
 
             };

@@ -1,8 +1,6 @@
 using System;
 using System.Collections.Generic;
 using SQLite;
-using static DataPace;
-using static MobilePOSWrapper;
 
 namespace IxvoLor
 {

@@ -37,7 +37,7 @@ namespace IxvoLor
             if (sender is SunPassType)
             {
                 accountNumber = orderRequest.AccountNumber;
-                productName = (SunPassType)sender == SunPassType.TransponaderReplenishment ? "Sunpass Transponder Replenishment" : "Traffic Documents";
+                productName = (SunPassType)sender == SunPassType.Replenishment ? "Sunpass Transponder Replenishment" : "Traffic Documents";
 
             }
             else if (sender is BPBillerDetails)

@@ -7,7 +7,7 @@ using System.Linq;
 using System.Threading.Tasks;
 
 
-namespace IxvoLor
+namespace IxvoLor.Demo_Classes
 {
     public static class DemoSalesReportPage 
     {

@@ -7,8 +7,6 @@ using SQLite;
 using Xamarin.Forms;
 using Xamarin.Forms.Xaml;
 using Acr.UserDialogs;
-using IxvoLor.Odoo;
-using SimpleStorage;
 using Newtonsoft.Json;
 using static Xamarin.Forms.Device;
 using IxvoLor.Interfaces;
@@ -192,7 +190,7 @@ namespace IxvoLor
                 }
             };
 
-            int columnCount = (int)Math.Truncate(Math.Min(App.ScreenWidth, App.ScreenHeight) / columnWidth);
+            int columnCount = (int)Math.Truncate((double)Math.Min(App.ScreenWidth, App.ScreenHeight) / columnWidth);
             for (var i = 0; i < columnCount; i++)
             {
                 gridTopProducts.ColumnDefinitions.Add(new ColumnDefinition

@@ -125,7 +125,7 @@ namespace IxvoLor
                     // the images endpoint.
                     await downloadList.ForEachAsync(s => DownloadFileAsync(
                             $"http://prepaidupdate.example{ path }{Path.GetFileNameWithoutExtension(s)}",
-                            s, 450000));
+                            s, 450000), null);
 
                     DependencyService.Get<ILog>().Info($"Time: {Environment.TickCount - time}ms", "DownloadImages");
                 }
@@ -177,7 +177,7 @@ namespace IxvoLor
             {
                 await downloadList.ForEachAsync(s => DownloadFileAsync(
                     "http://prepaidupdate.example" + uri + Path.GetFileNameWithoutExtension(s),
-                    s, 450000));
+                    s, 450000), null);
 
                 DependencyService.Get<ILog>().Info($"Time: {Environment.TickCount - time}ms",
                     "DownloadCarrierImages");
@@ -200,7 +200,7 @@ namespace IxvoLor
             {
                 await downloadList.ForEachAsync(s => DownloadFileAsync(
                     "http://prepaidupdate.example" + uri + Path.GetFileNameWithoutExtension(s),
-                    s, 450000));
+                    s, 450000), null);
             }
         }
     }

@@ -1,7 +1,4 @@
 using System;
-using CodeHelpers.Messaging;
-using Prepaid.Model;
-using PrepaidSVC.Modelos;
 using Splat;
 using Xamarin.Forms;
 

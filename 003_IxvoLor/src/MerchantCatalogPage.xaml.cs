@@ -3,8 +3,6 @@ using System.Collections.Generic;
 using System.Linq;
 using System.Threading.Tasks;
 using System.Windows.Input;
-using CodeHelpers.Messaging;
-using StarSdk;
 using Xamarin.Forms;
 
 namespace IxvoLor

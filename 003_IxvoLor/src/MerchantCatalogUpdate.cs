@@ -1,7 +1,6 @@
 using System;
 using System.Net;
 using System.Threading.Tasks;
-using IxvoLor.Models;
 using Newtonsoft.Json;
 using Xamarin.Forms;
 

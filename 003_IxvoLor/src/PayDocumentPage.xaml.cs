@@ -99,6 +99,38 @@ namespace IxvoLor
             _timer.Reset();
         }
 
+        /// <summary>
+        /// Three fields: the document number, the number again and the licence plate. The toll
+        /// data and the carrier come from the product.
+        /// </summary>
+        public PayDocumentPage(Database database, ITimer timer, Product product)
+        {
+            InitializeComponent();
+
+            _timer = timer;
+            _documentProduct = product;
+            _carrier = database.GetAllCarriers().FirstOrDefault(IsDocumentCarrier);
+            _sunPassDocument = database.GetTollProduct(int.Parse(product.Code));
+            _infoRequest = new TollsInfoRequest();
+            _maxEnabledField = 3;
+
+            CarrierName = _carrier?.Name;
+            PaymentOptions = new List<Tuple<bool, string>> { new Tuple<bool, string>(false, ""), new Tuple<bool, string>(false, "") };
+
+            TitleSize = DependencyService.Get<IFontSize>().GetLargeSize();
+            SubTitleSize = DependencyService.Get<IFontSize>().GetMediumSize();
+            IndexTitleSize = DependencyService.Get<IFontSize>().GetSmallSize();
+
+            AddCharCommand = new Command<string>(AddChar);
+            DeleteCharCommand = new Command<string>(DeleteChar);
+            PaymentClickCommand = new Command<string>(PaymentClick);
+
+            CreateStyles();
+            OnClearClicked(this, EventArgs.Empty);
+
+            App.Initializer.MainNavigation.PushTimeout(this);
+        }
+
         public async void OnTappedHelp(object sender, EventArgs args)
         {
             await Navigation.PushModalAsync(new TollsHelp(_carrier.Name,SunPassType.PayDocument));

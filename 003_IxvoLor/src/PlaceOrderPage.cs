@@ -7,11 +7,9 @@ using System.Text.RegularExpressions;
 using System.Threading.Tasks;
 using Xamarin.Forms;
 using Xamarin.Forms.Xaml;
-using DormeRenSecurityMobile;
 using Com.Synelio.Epsonsdk;
 using Com.Synelio.Starmicrosdk;
 using Android.App;
-using System.Diagnostics;
 using IxvoLor.Demo_Classes;
 using IxvoLor.Resx;
 using CustomExtensions;
@@ -48,6 +46,14 @@ namespace IxvoLor
         EpsonPrinter _printer;
         StarPrinter _printerStar;
         readonly SunmiPrinter _printerSunmi;
+        /// <summary>
+        /// For the intents: "CLOVER" releases the prepaid items of the register's order, an int
+        /// (RELEASE) releases the order with that id.
+        /// </summary>
+        public PlaceOrderPage(object sender) : this(sender, null)
+        {
+        }
+
         public PlaceOrderPage(object sender, AddOrderRequest orderRequest)
         {
             _printer = new EpsonPrinter(Android.App.Application.Context);
@@ -138,7 +144,7 @@ namespace IxvoLor
             {
                 Account = orderRequest.AccountNumber;
                 var t = (SunPassType)sender;
-                ProductName = t == SunPassType.Transponder ? AppResource.Transponder_Replenishment : AppResource.Traffic_Documents;
+                ProductName = t == SunPassType.Replenishment ? AppResource.Transponder_Replenishment : AppResource.Traffic_Documents;
             }
             else if (sender is BPBillerDetails)
             {
@@ -654,7 +660,7 @@ namespace IxvoLor
                         emailCompleted = true;
                     }
                 })
-            }, animate : false );
+            }, animated : false );
 
             // Waits until the modal command finishes. If the modal is closed without entering
             // data, the flag is never set and this loop keeps polling.
@@ -710,7 +716,7 @@ namespace IxvoLor
                             await PlaceOrder(parameters[1] as string);
                         }
                     })
-                }, animate : false );
+                }, animated : false );
             }
 
             // This runs as soon as the cashier modal is pushed, before the order is placed from

@@ -62,6 +62,30 @@ namespace IxvoLor
 		/// <value>The delete char command.</value>
 		public ICommand DeleteCharCommand {get;protected set;}
 
+		/// <summary>
+		/// Three fields: the phone number, the phone number again and the ZIP code.
+		/// </summary>
+		public PlansInquiryPage(Database database, ITimer timer)
+		{
+			InitializeComponent ();
+
+			_timer = timer;
+			_infoRequest = new GetPlansProductsRequest ();
+			_maxEnabledField = 3;
+
+			TitleSize = DependencyService.Get<IFontSize> ().GetLargeSize ();
+			SubTitleSize = DependencyService.Get<IFontSize> ().GetMediumSize ();
+			SmallTitleSize = DependencyService.Get<IFontSize> ().GetSmallSize ();
+
+			AddCharCommand = new Command<string> (AddChar);
+			DeleteCharCommand = new Command<string> (DeleteChar);
+
+			CreateStyles ();
+			OnClearClicked (this, EventArgs.Empty);
+
+			App.Initializer.MainNavigation.PushTimeout (this);
+		}
+
 		protected void CreateStyles()
 		{
 			// Create an instance of the service that provides the font size to use for this platform.

@@ -88,9 +88,9 @@ namespace IxvoLor
 			base.OnSizeAllocated (width, height);
 			bool orientation = height > width;
 			if (orientation) {
-				gridView.Orientation = Orientation.Portrait;
+				gridView.Orientation = XLabs.Forms.Controls.Orientation.Portrait;
 			} else {
-				gridView.Orientation = Orientation.Lanscape;
+				gridView.Orientation = XLabs.Forms.Controls.Orientation.Lanscape;
 			}
 			RotationHelper.FixToolBar (orientation, rootLayout);
 		}

@@ -1,4 +1,3 @@
-using Prepaid.Models;
 using System;
 using System.Threading.Tasks;
 using System.Windows.Input;

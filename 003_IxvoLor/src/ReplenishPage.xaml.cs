@@ -116,6 +116,38 @@ namespace IxvoLor
             }
         }
 
+        /// <summary>
+        /// Three fields: the transponder number, the number again and the amount. The toll data
+        /// and the carrier come from the product; the amounts offered are the product's own.
+        /// </summary>
+        public ReplenishPage(Database database, ITimer timer, Product product)
+        {
+            InitializeComponent();
+
+            _timer = timer;
+            _replenishProduct = product;
+            _carrier = database.GetAllCarriers().FirstOrDefault(isSelected);
+            _sunPassReplenish = database.GetTollProduct(int.Parse(product.Code));
+            _infoRequest = new TollsInfoRequest();
+            _maxEnabledField = 3;
+
+            CarrierName = _carrier?.Name;
+            Denominations = new ProductLoadDetail(product).Denominations;
+
+            TitleSize = DependencyService.Get<IFontSize>().GetLargeSize();
+            SubTitleSize = DependencyService.Get<IFontSize>().GetMediumSize();
+            SmallTitleSize = DependencyService.Get<IFontSize>().GetSmallSize();
+
+            AddCharCommand = new Command<string>(AddNewChar);
+            DeleteCharCommand = new Command<string>(RemoveChar);
+            SelectDenominationCommand = new Command<decimal>(SelectNewDenomination);
+
+            CreateStyles();
+            OnClearClicked(this, EventArgs.Empty);
+
+            App.Initializer.MainNavigation.PushTimeout(this);
+        }
+
         public async void OnTappedHelp(object sender, EventArgs args)
         {
             await Navigation.PushModalAsync(

@@ -50,6 +50,22 @@ namespace IxvoLor
         public bool IsTextVisible => false;
         public bool IsEmailEnabled => !App.Initializer.Preferences.Get<bool>(Preference.DemoMode);
 
+        /// <summary>
+        /// The report asked for is today's until another is chosen; both dates start at today.
+        /// </summary>
+        public ReportsPage(string cashierNumber)
+        {
+            InitializeComponent();
+            CreateStyles();
+
+            _cashierNumber = cashierNumber;
+            ReportDates = new List<string> { DateTime.Now.ToString(DateFormat), DateTime.Now.ToString(DateFormat) };
+            DownloadButtonTitle = "Get: " + ReportDates[0];
+
+            BindingContext = this;
+            App.Initializer.MainNavigation.PushTimeout(this);
+        }
+
         protected void CreateStyles()
         {
             Style buttonStyle = new Style(typeof(Button))

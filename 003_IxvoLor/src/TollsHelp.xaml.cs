@@ -72,11 +72,3 @@ namespace IxvoLor
         }
 	}
 }
-
-namespace IxvoLor
-{
-    public enum SunPassType
-    {
-        Replenishment, PayDocument
-    }
-}

@@ -1,6 +1,6 @@
 // Stands for the company's web services: every endpoint the app calls (update, image, order,
-// report, receipt, SMS, merchant, toll, plans, lead, ACH and billing services, api/billpayment and
-// the demo-mode toggle), answered by path on whatever host the request names, with the JSON shapes
+// report, receipt, SMS, merchant, toll, plans, lead, ACH and billing services, api/billpayment,
+// the demo-mode toggle and the OAuth2 token service of the registration calls), answered by path on whatever host the request names, with the JSON shapes
 // the app's own classes write and read. The work is done on the Store.
 using System.Globalization;
 using System.Net;
@@ -25,6 +25,12 @@ namespace Server
             app.MapGet("/api/images/{name}", (string name) => Results.File(Images.Png(name), "image/png"));
             app.MapGet("/logos/TicketLogo.bmp", () => Results.File(Images.Logo(), "image/bmp"));
             app.MapMethods("/api/billpayment", new[] { "GET", "POST" }, () => Locked(store, () => BillPayment(store)));
+            app.MapPost("/token", async (HttpRequest r) =>
+            {
+                var form = r.HasFormContentType ? await r.ReadFormAsync() : FormCollection.Empty;
+                r.HttpContext.Response.Headers.CacheControl = "no-store";
+                return Locked(store, () => Token(store, form));
+            });
 
             Post(app, store, "/api/merchant/GetMerchantCatalog", Catalog);
             Post(app, store, "/api/orders/addorder", AddOrder);
@@ -667,10 +673,45 @@ namespace Server
 
         #endregion
 
-        #region Registration (leads, merchant creation, ACH micro-debit validation)
+        #region Registration (OAuth2 token, leads, merchant creation, ACH micro-debit validation)
+
+        /// <summary>
+        /// OAuth2 client credentials grant: the client id is one of the app's package names and the
+        /// client secret the terminal's serial number. A device that registers is not known yet, so
+        /// any serial number is taken. Refusals are the OAuth2 error object; a token lasts an hour.
+        /// </summary>
+        static IResult Token(Store store, IFormCollection form)
+        {
+            string grantType = form["grant_type"], clientId = form["client_id"], secret = form["client_secret"];
+            if (string.IsNullOrEmpty(grantType))
+                return Results.Json(new { error = "invalid_request", error_description = "grant_type is required" }, Store.Json, statusCode: 400);
+            if (grantType != "client_credentials")
+                return Results.Json(new { error = "unsupported_grant_type", error_description = $"Unsupported grant type '{grantType}'" }, Store.Json, statusCode: 400);
+            if (!store.Seed.OAuthClients.Contains(clientId) || string.IsNullOrWhiteSpace(secret))
+                return Results.Json(new { error = "invalid_client", error_description = "Unknown client or no client secret" }, Store.Json, statusCode: 401);
+            store.State.Tokens.RemoveAll(t => t.ExpiresAt <= DateTime.Now);
+            var token = new AccessToken { Token = Convert.ToHexString(RandomNumberGenerator.GetBytes(20)), ClientId = clientId, SerialNumber = secret, ExpiresAt = DateTime.Now.AddHours(1) };
+            store.State.Tokens.Add(token);
+            store.Save();
+            return Ok(new { access_token = token.Token, token_type = "Bearer", expires_in = 3600 });
+        }
+
+        /// <summary>
+        /// Null when the request carries "Authorization: Bearer TOKEN" with a token the token
+        /// service issued that has not expired; else the 401 answer with its WWW-Authenticate header.
+        /// </summary>
+        static IResult BearerRefusal(Store store, HttpRequest request)
+        {
+            var header = request.Headers.Authorization.ToString();
+            var token = header.StartsWith("Bearer ", StringComparison.OrdinalIgnoreCase) ? header.Substring(7).Trim() : null;
+            if (store.State.Tokens.Any(t => t.Token == token && t.ExpiresAt > DateTime.Now)) return null;
+            request.HttpContext.Response.Headers.WWWAuthenticate = token == null ? "Bearer" : "Bearer error=\"invalid_token\"";
+            return Results.Text(token == null ? "A Bearer token is required" : "The access token is unknown or has expired", statusCode: 401);
+        }
 
         static IResult AddLead(Store store, JsonNode body, HttpRequest request)
         {
+            if (BearerRefusal(store, request) is IResult refusal) return refusal;
             if (string.IsNullOrWhiteSpace(Str(body, "BusinessName"))) return Results.BadRequest("BusinessName is required");
             var lead = body.DeepClone().AsObject();
             lead["ReceivedAt"] = DateTime.Now;
@@ -684,9 +725,10 @@ namespace Server
             Digits(Str(account, "RoutingNumber"), 9, 9) && Digits(Str(account, "AccountNumber"), 4, 17)
             && Str(account, "RoutingNumber").Select((c, i) => (c - '0') * new[] { 3, 7, 1 }[i % 3]).Sum() % 10 == 0;
 
-        /// <summary>The response is the new merchant id as plain text, or 0 when refused.</summary>
+        /// <summary>Needs a Bearer token. The response is the new merchant id as plain text, or 0 when refused.</summary>
         static IResult CreateMerchant(Store store, JsonNode body, HttpRequest request)
         {
+            if (BearerRefusal(store, request) is IResult refusal) return refusal;
             var lead = body["Lead"];
             var serial = Str(body["Account"], "SerialNumber") ?? Str(lead, "SerialNumber") ?? "";
             if (string.IsNullOrWhiteSpace(Str(lead, "BusinessName")) || !BankAccountValid(body["Account"]?["Account"])) return Results.Text("0", statusCode: 400);
@@ -710,12 +752,13 @@ namespace Server
 
         /// <summary>
         /// Starts a micro-debit (its amount goes to the outbox, as the bank statement would show it).
-        /// With an Authorization header the answer is BaseResponse&lt;bool&gt; (Message = the
-        /// transaction id); without, the transaction id as plain text, 0 when refused.
+        /// With an Authorization header (its Bearer token checked) the answer is BaseResponse&lt;bool&gt;
+        /// (Message = the transaction id); without, the transaction id as plain text, 0 when refused.
         /// </summary>
         static IResult ValidateAccount(Store store, JsonNode body, HttpRequest request)
         {
             var authorized = !string.IsNullOrEmpty(request.Headers.Authorization);
+            if (authorized && BearerRefusal(store, request) is IResult refusal) return refusal;
             var account = body["Account"];
             if (!BankAccountValid(account))
                 return authorized ? Ok(new { ErrorCode = 400, Message = "Invalid routing or account number", Data = false }) : Results.Text("0");

@@ -13,6 +13,7 @@ namespace Server
         public int FirstOrderNumber { get; set; }
         public int FirstMerchantId { get; set; }
         public int FirstTerminalId { get; set; }
+        public List<string> OAuthClients { get; set; }
         public List<Country> Countries { get; set; }
         public List<CarrierRow> Carriers { get; set; }
         public List<Merchant> Merchants { get; set; }
@@ -175,6 +176,14 @@ namespace Server
         public bool Validated { get; set; }
     }
 
+    public class AccessToken
+    {
+        public string Token { get; set; }
+        public string ClientId { get; set; }
+        public string SerialNumber { get; set; }
+        public DateTime ExpiresAt { get; set; }
+    }
+
     public class State
     {
         public int NextOrderNumber { get; set; }
@@ -189,6 +198,7 @@ namespace Server
         public List<JsonObject> Leads { get; set; } = new List<JsonObject>();
         public List<AchValidation> AchValidations { get; set; } = new List<AchValidation>();
         public List<JsonObject> Inquiries { get; set; } = new List<JsonObject>();
+        public List<AccessToken> Tokens { get; set; } = new List<AccessToken>();
     }
 
     public class Store

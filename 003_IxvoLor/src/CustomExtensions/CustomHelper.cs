@@ -6,7 +6,6 @@ using System.Security.Cryptography;
 using System.Text;
 using System.Threading;
 using System.Threading.Tasks;
-using Java.Lang;
 using Java.Util;
 using IxvoLor;
 using Xamarin.Forms;
@@ -191,7 +190,7 @@ namespace CustomExtensions
                 case Device.iOS:
                     sema = new SemaphoreSlim(1);
                     break;
-                case Device.WinPhone:
+                case Device.UWP:
                     sema = new SemaphoreSlim(1, 5);
                     break;
             }

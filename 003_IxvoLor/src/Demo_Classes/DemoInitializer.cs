@@ -1,6 +1,5 @@
 using System.Threading.Tasks;
 using Acr.UserDialogs;
-using IxvoLor.Pages.Update;
 using Xamarin.Forms;
 
 namespace IxvoLor.Demo_Classes

@@ -1,10 +1,8 @@
 using Android.Content;
-using Android.Net;
 using Android.Util;
 using Clover.Synelio.Com.Cloversdk;
 using IxvoLor;
 using Newtonsoft.Json.Converters;
-using Org.Json;
 using System;
 using System.Collections.Generic;
 using System.Linq;

@@ -5,6 +5,7 @@ using Android.Runtime;
 using Android.Webkit;
 using Java.Interop;
 using IxvoLor;
+using IxvoLor.Droid;
 
 using WebView = Android.Webkit.WebView;
 using Xamarin.Forms;

@@ -1,15 +1,13 @@
 using Java.Net;
 using System;
 using System.Linq;
-using Prepaid.Droid;
-using Android.Net;
 using Android.OS;
 using Android.App;
-using Prepaid;
 using System.Net.NetworkInformation;
 using Android.Content;
 using CustomExtensions;
 
+[assembly: Xamarin.Forms.Dependency(typeof(IxvoLor.Droid.DeviceIdentifier_Android))]
 namespace IxvoLor.Droid
 {
     public class DeviceIdentifier_Android : IDeviceIdentifier
@@ -20,7 +18,7 @@ namespace IxvoLor.Droid
         {
             byte[] mac = null;
 
-            var nets = Java.Net.NetworkInterface.NetworkInterfaces.GetEnumerable();
+            var nets = Java.Net.NetworkInterface.NetworkInterfaces.GetEnumerable<Java.Net.NetworkInterface>();
 
             var interfaces = nets.Select(n => n).ToList();
 

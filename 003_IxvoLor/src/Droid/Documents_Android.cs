@@ -1,8 +1,6 @@
 using System;
-using Android.Net;
 using Android.OS;
 using Android.App;
-using Prepaid;
 using System.Resources;
 using Android;
 using System.IO;
@@ -11,6 +9,7 @@ using Android.Content;
 using System.IO.Compression;
 using CustomExtensions;
 
+[assembly: Xamarin.Forms.Dependency(typeof(IxvoLor.Droid.Documents_Android))]
 namespace IxvoLor.Droid
 {
     public class Documents_Android : IDocuments

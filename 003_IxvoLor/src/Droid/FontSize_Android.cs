@@ -1,8 +1,8 @@
 using Xamarin.Forms;
-using Prepaid;
 using Android.Content;
 using Android.App;
 
+[assembly: Xamarin.Forms.Dependency(typeof(IxvoLor.Droid.FontSize_Android))]
 namespace IxvoLor.Droid
 {
     public class FontSize_Android : IFontSize

@@ -1,19 +1,14 @@
 using System;
 using System.Collections.Generic;
 using Android.OS;
-using Prepaid;
 using Android.Content;
-using Prepaid.Payments.Adyen;
-using Prepaid.Payments.Sunmi;
-using Prepaid.Payments.Clover_REST;
 
-using Android.Net;
 using Android.Widget;
 using System.Threading.Tasks;
 using Xamarin.Forms;
-using Prepaid.CommonModels.Clover;
 using Android.App;
 
+[assembly: Xamarin.Forms.Dependency(typeof(IxvoLor.Droid.IntentResult_Android))]
 namespace IxvoLor.Droid
 {
     public class IntentResult_Android : IIntentResults

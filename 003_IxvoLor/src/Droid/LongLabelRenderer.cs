@@ -1,6 +1,4 @@
 using Android.Graphics;
-using Prepaid.Droid;
-using Prepaid.Manager;
 using Xamarin.Forms;
 using Xamarin.Forms.Platform.Android;
 

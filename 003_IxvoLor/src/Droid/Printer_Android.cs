@@ -1,18 +1,15 @@
 using System;
 using System.Collections.Generic;
-using Prepaid;
 using Xamarin.Forms;
 using Android.Content;
 using Android.App;
-using Prepaid.Manager;
-using PeripheralManager.PrintingAdapters;
 
 using Java.IO;
 using IxvoLor.Droid;
-using Prepaid.Printers.Styles.Enums;
 
 
 
+[assembly: Xamarin.Forms.Dependency(typeof(IxvoLor.Droid.Printer_Android))]
 namespace IxvoLor.Droid
 {
     /// <summary>

@@ -1,9 +1,9 @@
 using System;
 using System.IO;
-using Prepaid;
 using SQLite;
 using Xamarin.Forms;
 
+[assembly: Xamarin.Forms.Dependency(typeof(IxvoLor.Droid.SQLite_Android))]
 namespace IxvoLor.Droid
 {
     public class SQLite_Android : ISQLite

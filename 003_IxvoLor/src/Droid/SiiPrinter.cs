@@ -2,9 +2,7 @@ using IxvoLor;
 using IxvoLor.Droid;
 using Xamarin.Forms;
 using System.Collections.Generic;
-using SunmiSDK;
 
-[assembly: Dependency(typeof(SiiPrinter))]
 namespace IxvoLor.Droid
 {
     public class SiiPrinter : IRealPrinter

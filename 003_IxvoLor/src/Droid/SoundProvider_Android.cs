@@ -1,5 +1,4 @@
 using Android.Media;
-using Prepaid;
 using System.Threading.Tasks;
 using Xamarin.Forms;
 

@@ -4,9 +4,8 @@ using Android.OS;
 using Android;
 using Android.Content;
 using Android.Util;
-using Prepaid;
+using Prepaid = IxvoLor.Droid;
 using Xamarin.Forms;
-using Prepaid.CommonModels.ProcessManager;
 using CustomExtensions;
 
 namespace IxvoLor.Droid

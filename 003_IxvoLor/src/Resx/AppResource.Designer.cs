@@ -142,6 +142,22 @@ namespace IxvoLor.Resx
             }
         }
         
+        internal static string Products
+        {
+            get
+            {
+                return ResourceManager.GetString("Products", resourceCulture);
+            }
+        }
+        
+        internal static string Carriers
+        {
+            get
+            {
+                return ResourceManager.GetString("Carriers", resourceCulture);
+            }
+        }
+        
         internal static string SELECT_THE_CARD_TYPE
         {
             get

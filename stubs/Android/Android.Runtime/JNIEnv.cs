@@ -67,7 +67,7 @@ namespace Android.Runtime
 		public JValue (IntPtr value) : this () { l = value; }
 	}
 
-	public static class JNIEnv
+	public static partial class JNIEnv
 	{
 		public static IntPtr NewString (string text) => JavaVm.NewLocalRef (text);
 

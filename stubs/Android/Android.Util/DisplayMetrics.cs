@@ -1,5 +1,6 @@
 // Stand-in for Mono.Android's Android.Content.Res.Resources and Android.Util.DisplayMetrics: the device's screen
-// (Resources.System.DisplayMetrics), which every Context's Resources gives.
+// (Resources.System.DisplayMetrics), which every Context's Resources gives: a countertop register's 8-inch
+// landscape screen, 1280x800 pixels at 1.5 pixels per dp (hdpi).
 using Android.Runtime;
 using Android.Util;
 
@@ -8,9 +9,10 @@ namespace Android.Util
 	[Register ("android/util/DisplayMetrics", DoNotGenerateAcw = true)]
 	public sealed partial class DisplayMetrics : Java.Lang.Object
 	{
-		public int WidthPixels { get; set; } = 1080;
-		public int HeightPixels { get; set; } = 1920;
-		public float Density { get; set; } = 2.0f;
+		public int WidthPixels { get; set; } = 1280;
+		public int HeightPixels { get; set; } = 800;
+		public float Density { get; set; } = 1.5f;
+		public float ScaledDensity { get; set; } = 1.5f;
 	}
 }
 

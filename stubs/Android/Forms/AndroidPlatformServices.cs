@@ -104,14 +104,17 @@ namespace Xamarin.Forms.Platform.Android
         /// </summary>
         public void StartTimer(TimeSpan interval, Func<bool> callback)
         {
+            var stopped = false;
             Timer timer = null;
             timer = new Timer(_ => MainLooper.Post(() =>
             {
-                if (!callback())
+                if (!stopped && !callback())
                 {
+                    stopped = true;
                     timer.Dispose();
                 }
-            }), null, interval, interval);
+            }), null, Timeout.Infinite, Timeout.Infinite);
+            timer.Change(interval, interval);
         }
 
         public void QuitApplication()
