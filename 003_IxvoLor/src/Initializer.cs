@@ -70,10 +70,10 @@ namespace IxvoLor
         /// <summary>
         /// Reference of the last toll or plans inquiry, sent with the order that follows it.
         /// </summary>
-        public string InquiryReferenceNumber { get; set; }
-        public string PlansPhone { get; set; }
-        public string PlansZipCode { get; set; }
-        public string LastEmailEntered { get; set; }
+        public string InquiryReferenceNumber { get; set; } = "";
+        public string PlansPhone { get; set; } = "";
+        public string PlansZipCode { get; set; } = "";
+        public string LastEmailEntered { get; set; } = "";
 
         public string UIlanguage { get; set; } = "en-US";
 

@@ -1,38 +1,72 @@
 using System;
+using System.Collections.Generic;
 using System.Diagnostics;
-using System.Globalization;
 using System.IO;
 using System.Linq;
 using System.Runtime.InteropServices;
 using System.Threading;
-using IxvoLor;
-using IxvoLor.Interfaces;
-using SQLite;
+using Android.App;
+using Android.Content;
+using Android.Runtime;
+using IxvoLor.Droid;
 using Xamarin.Forms;
 using Xunit;
 
 namespace IxvoLor.Tests.App
 {
     /// <summary>
-    /// The app's host for the tests that go through App.Initializer: the web services stand-in
-    /// (stubs/Server) with this process's proxy settings pointed at it, Xamarin.Forms started on
-    /// the Android stand-in, a data folder of its own, and the device services the app asks
-    /// DependencyService for (their Android implementations come with the Android head).
-    /// One per test process: a process reads its proxy and CA settings once.
+    /// The one app host of this test process, shared by the App tests (collection "App host") and
+    /// the Droid tests (DroidDevice.Start): the web services stand-in (stubs/Server) with this
+    /// process's proxy settings pointed at it, the app's MainApplication made and created on a
+    /// home folder of its own (HOME: the app's database, settings and images), Xamarin.Forms
+    /// started on an activity (Screen, Forms.Context) of its own thread, and a host that records
+    /// what the app asks of Android. The device services are the app's own Android ones
+    /// ([assembly: Dependency] of its Droid head); the device is not the register unless a test
+    /// sets Build.Manufacturer to "Clover". Started once, on first use, and stopped when the
+    /// process ends: a process reads its proxy and CA settings once, and Forms, DependencyService,
+    /// Application.Context and AndroidHost.Current are process-wide.
+    ///
+    /// Pages/ tests join it with [Collection(AppHostCollection.Name)] and change none of that
+    /// process-wide state: no Forms.Init with another context (use AppHostFixture.Screen, not a
+    /// new Activity), no new Android Application (Application.Context is the app's MainApplication),
+    /// no DependencyService.Register of doubles, no server, HOME or proxy variables of their own.
+    /// A page test that needs a live main thread calls Forms.Init(AppHostFixture.Screen, null) on a
+    /// thread of its own (Forms.Context stays the same activity) and runs MainLooper.RunPending
+    /// there. What a test sets on the device (Build.Manufacturer, App.IntentAction) it sets back.
     /// </summary>
-    public sealed class AppHostFixture : IDisposable
+    public sealed class AppHostFixture
     {
+        public sealed class Host : RecordingHost
+        {
+            /// <summary>The register's apps take these actions.</summary>
+            public readonly HashSet<string> Handled = new HashSet<string>();
+
+            public override ComponentName ResolveActivity(Intent intent)
+            {
+                return intent.Component ?? (Handled.Contains(intent.Action) ? new ComponentName("com.clover.register", intent.Action) : null);
+            }
+
+            public Intent LastStarted => StartedActivities.LastOrDefault().Intent;
+        }
+
         public static readonly string DataFolder = Path.Combine(Path.GetTempPath(), "ixvolor-tests-" + Guid.NewGuid().ToString("N"));
 
-        /// <summary>Whether the device is the register (IClover).</summary>
-        public static bool OnRegister;
+        /// <summary>The activity on screen (Forms.Context).</summary>
+        public static Android.App.Activity Screen { get; private set; }
 
-        readonly Process _server;
+        static readonly Lazy<Host> host = new Lazy<Host>(Boot);
 
         [DllImport("libc")]
         static extern int setenv(string name, string value, int overwrite);
 
         public AppHostFixture()
+        {
+            Start();
+        }
+
+        public static Host Start() => host.Value;
+
+        static Host Boot()
         {
             Directory.CreateDirectory(DataFolder);
             var root = AppContext.BaseDirectory;
@@ -43,8 +77,9 @@ namespace IxvoLor.Tests.App
             var start = new ProcessStartInfo("dotnet") { RedirectStandardOutput = true, UseShellExecute = false };
             foreach (var arg in new[] { serverDll, "--port", "0", "--data", Path.Combine(DataFolder, "server") })
                 start.ArgumentList.Add(arg);
-            _server = Process.Start(start);
-            for (var line = _server.StandardOutput.ReadLine(); line != "READY"; line = _server.StandardOutput.ReadLine())
+            var server = Process.Start(start);
+            AppDomain.CurrentDomain.ProcessExit += (sender, e) => Stop(server);
+            for (var line = server.StandardOutput.ReadLine(); line != "READY"; line = server.StandardOutput.ReadLine())
             {
                 if (line == null)
                     throw new InvalidOperationException("The web services stand-in stopped before it was ready.");
@@ -55,20 +90,19 @@ namespace IxvoLor.Tests.App
                 if (line.StartsWith("SSL_CERT_FILE="))
                     setenv("SSL_CERT_FILE", line.Substring(equals + 1), 1);
             }
+            Environment.SetEnvironmentVariable("HOME", DataFolder);
             Environment.SetEnvironmentVariable("SIMPLESTORAGE_DIR", DataFolder);
 
-            // Forms' main thread is one of its own, so these tests' awaits do not wait on it.
-            var main = new Thread(() => Forms.Init(new DeviceContext(), null));
+            var recording = new Host();
+            AndroidHost.Current = recording;
+            new MainApplication(IntPtr.Zero, JniHandleOwnership.DoNotTransfer).OnCreate();
+            Screen = new Android.App.Activity();
+            // Forms' main thread is one of its own, so the tests' awaits do not wait on it.
+            var main = new Thread(() => Forms.Init(Screen, null));
             main.Start();
             main.Join();
-            DependencyService.Register<ISQLite, DeviceSQLite>();
-            DependencyService.Register<IDocuments, DeviceDocuments>();
-            DependencyService.Register<IDeviceIdentifier, Device>();
-            DependencyService.Register<IClover, Device>();
-            DependencyService.Register<IIntentResults, Device>();
-            DependencyService.Register<ILog, DeviceLog>();
-            DependencyService.Register<IFontSize, DeviceFontSize>();
-            DependencyService.Register<ILocalise, DeviceLocale>();
+            Screen.PerformCreate(null);
+            Xamarin.Forms.Application.SetCurrentApplication(new Xamarin.Forms.Application());
 
             // The screen, in dp, as the Android head stores it before the app starts.
             IxvoLor.App.ScreenWidth = 800;
@@ -78,13 +112,14 @@ namespace IxvoLor.Tests.App
             // The app starts on a terminal that is not the register, so its registration wizard
             // is the lead one.
             _ = IxvoLor.App.Initializer.GetRegistrationController;
+            return recording;
         }
 
-        public void Dispose()
+        static void Stop(Process server)
         {
-            _server.Kill(true);
-            _server.WaitForExit();
-            _server.Dispose();
+            server.Kill(true);
+            server.WaitForExit();
+            server.Dispose();
             try
             {
                 Directory.Delete(DataFolder, true);
@@ -93,69 +128,6 @@ namespace IxvoLor.Tests.App
             {
                 // A write the app started in the background (an image, a setting) was still going.
             }
-        }
-
-        sealed class DeviceContext : Android.Content.Context
-        {
-        }
-
-        sealed class DeviceSQLite : ISQLite
-        {
-            public SQLiteConnection GetConnection() => new SQLiteConnection(Path.Combine(DataFolder, Database.DatabaseName));
-        }
-
-        sealed class DeviceDocuments : IDocuments
-        {
-            public string GetImagesPath() => Directory.CreateDirectory(Path.Combine(DataFolder, ImagesConstant.ImagesFolderName)).FullName;
-            public string GetFlagsFolder() => Path.Combine(DataFolder, ImagesConstant.FlagsFolderName);
-            public bool CreateFlagsFolder() => false;
-            public bool ImageExist(string imagePath) => File.Exists(imagePath);
-            public FileStream openImg(string imagePath) => File.OpenRead(imagePath);
-        }
-
-        /// <summary>
-        /// A terminal whose serial number is not known to the device (the server's terminal
-        /// 10076116 of merchant 834, the app's default merchant row).
-        /// </summary>
-        sealed class Device : IDeviceIdentifier, IClover, IIntentResults
-        {
-            public string GetDeviceIdentifier() => "";
-            public string GetApplicationVersion() => "1.0";
-            public string GetApplicationIdentifier() => "com.ellafen.prepaidmini";
-            public bool IsRunningClover() => OnRegister;
-            public bool IsCloverStation() => false;
-            public System.Threading.Tasks.Task<Droid.MerchantInfo> GetMerchantInformation() => System.Threading.Tasks.Task.FromResult<Droid.MerchantInfo>(null);
-            public void SendIntentResult(string action, string command, string content) => throw new NotSupportedException();
-            public void SendIntentMultipleResults(string action, System.Collections.Generic.List<Tuple<string, string>> commands) => throw new NotSupportedException();
-            public void SendOrderToClover(string productName, decimal amount, CommandResponse response, bool isTaxable = false) => throw new NotSupportedException();
-            public System.Threading.Tasks.Task<System.Collections.Generic.List<string>> GetPrepaidLineItems(string orderId) => throw new NotSupportedException();
-            public void StartManualPay(decimal totalAmount) => throw new NotSupportedException();
-            public void StartManualRefund(decimal amount) => throw new NotSupportedException();
-            public void PrintReceipt(string textToPrint) => throw new NotSupportedException();
-            public void StartApplication(string packageName) => throw new NotSupportedException();
-            public void StartRegisterOrder(string orderId) => throw new NotSupportedException();
-        }
-
-        sealed class DeviceLog : ILog
-        {
-            public void Info(string message, string tag = "", int line = 0, string path = "")
-            {
-            }
-        }
-
-        sealed class DeviceLocale : ILocalise
-        {
-            public CultureInfo GetCurrentCultureInfo() => CultureInfo.CurrentUICulture;
-            public void SetLocale(CultureInfo ci) => CultureInfo.CurrentUICulture = ci;
-        }
-
-        sealed class DeviceFontSize : IFontSize
-        {
-            public int GetSmallSize() => 12;
-            public int GetMediumSize() => 16;
-            public int GetPlusSize() => 18;
-            public int GetLargeSize() => 22;
-            public int GetExtraLargeSize() => 28;
         }
     }
 

@@ -1,5 +1,6 @@
 using System;
 using System.Linq;
+using Android.OS;
 using IxvoLor;
 using Xunit;
 
@@ -17,7 +18,7 @@ namespace IxvoLor.Tests.App
         [InlineData(true, typeof(RegistrationCloverAchSameDay), new[] { Steps.Account, Steps.Ach, Steps.Review })]
         public void TheRegisterDeviceCreatesTheMerchantOtherTerminalsRegisterALead(bool onRegister, Type expected, Steps[] steps)
         {
-            AppHostFixture.OnRegister = onRegister;
+            Build.Manufacturer = onRegister ? "Clover" : "unknown";
             try
             {
                 var controller = new Initializer().GetRegistrationController;
@@ -27,7 +28,7 @@ namespace IxvoLor.Tests.App
             }
             finally
             {
-                AppHostFixture.OnRegister = false;
+                Build.Manufacturer = "unknown";
             }
         }
 
@@ -48,7 +49,7 @@ namespace IxvoLor.Tests.App
         public void ARegistrationLeftHalfwayContinuesWhereItStoppedWithWhatWasEntered()
         {
             var preferences = IxvoLor.App.Initializer.Preferences;
-            AppHostFixture.OnRegister = true;
+            Build.Manufacturer = "Clover";
             try
             {
                 var controller = new Initializer().GetRegistrationController;
@@ -68,7 +69,7 @@ namespace IxvoLor.Tests.App
             }
             finally
             {
-                AppHostFixture.OnRegister = false;
+                Build.Manufacturer = "unknown";
                 preferences.Put(Preference.RegistrationController, null);
             }
         }

@@ -10,7 +10,7 @@ using Devices;
 using IxvoLor.Droid;
 using Xamarin.Forms;
 using Xunit;
-using Host = IxvoLor.Tests.Droid.DroidDevice.Host;
+using Host = IxvoLor.Tests.App.AppHostFixture.Host;
 
 namespace IxvoLor.Tests.Droid
 {
