@@ -5,13 +5,23 @@ using System.Diagnostics;
 using System.Globalization;
 using System.Runtime.ExceptionServices;
 using System.Threading;
+using IxvoLor.Tests.App;
 using Xamarin.Forms;
 using Xamarin.Forms.Internals;
 using Xamarin.Forms.Platform.Android;
+using Xunit;
 
 namespace IxvoLor.Tests.Pages
 {
     using App = IxvoLor.App;
+
+    /// <summary>
+    /// The page tests: they run in the app host (AppHostFixture) through PageHost.
+    /// </summary>
+    [Collection(AppHostCollection.Name)]
+    public abstract class PageTests
+    {
+    }
 
     /// <summary>
     /// Shows the app's pages on the Android stand-in as its Android head does, in the app host of
@@ -22,10 +32,10 @@ namespace IxvoLor.Tests.Pages
         static bool _updated;
 
         /// <summary>
-        /// Runs body on a main thread of its own, started as the Android head starts one: the
-        /// app's Application, Forms.Init with an activity on this thread, the device's screen size,
-        /// the culture App.OnStart sets, the terminal's data brought from the web services
-        /// stand-in by the app's updaters (once), then App.
+        /// Runs body on a main thread of its own, started as the Android head starts one: Forms.Init
+        /// with the app host's activity on this thread, the culture App.OnStart sets, the terminal's
+        /// data brought from the web services stand-in by the app's updaters (once), then App, and
+        /// puts back the Application.Current it found.
         /// </summary>
         public static void Run(Action<App> body)
         {
@@ -34,16 +44,7 @@ namespace IxvoLor.Tests.Pages
             {
                 try
                 {
-                    if (Android.App.Application.Context == null)
-                    {
-                        new Android.App.Application().OnCreate();
-                    }
-                    var activity = new Android.App.Activity();
-                    Forms.Init(activity, null);
-                    var metrics = activity.Resources.DisplayMetrics;
-                    App.ScreenWidth = (int)(metrics.WidthPixels / metrics.Density);
-                    App.ScreenHeight = (int)(metrics.HeightPixels / metrics.Density);
-                    App.ScreenDensity = metrics.Density;
+                    Forms.Init(AppHostFixture.Screen, null);
                     CultureInfo.CurrentCulture = new CultureInfo("en-US");
                     if (!_updated)
                     {
@@ -54,7 +55,15 @@ namespace IxvoLor.Tests.Pages
                         update.GetAwaiter().GetResult();
                         _updated = true;
                     }
-                    body(new App());
+                    var current = Application.Current;
+                    try
+                    {
+                        body(new App());
+                    }
+                    finally
+                    {
+                        Application.SetCurrentApplication(current);
+                    }
                 }
                 catch (Exception e)
                 {

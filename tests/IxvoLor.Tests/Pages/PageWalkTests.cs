@@ -1,7 +1,6 @@
 using System;
 using System.Collections.Generic;
 using System.Linq;
-using IxvoLor.Tests.App;
 using Xamarin.Forms;
 using Xunit;
 
@@ -9,8 +8,7 @@ namespace IxvoLor.Tests.Pages
 {
     using App = IxvoLor.App;
 
-    [Collection(AppHostCollection.Name)]
-    public class PageWalkTests
+    public class PageWalkTests : PageTests
     {
         /// <summary>
         /// Every page the app's navigation reaches, built as its caller builds it from the

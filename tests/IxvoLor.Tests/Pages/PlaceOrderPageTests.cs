@@ -1,4 +1,3 @@
-using IxvoLor.Tests.App;
 using Xunit;
 
 namespace IxvoLor.Tests.Pages
@@ -10,8 +9,7 @@ namespace IxvoLor.Tests.Pages
     /// percentage of the amount when its FeeType is 0) and the merchant's sales tax when it is
     /// applied.
     /// </summary>
-    [Collection(AppHostCollection.Name)]
-    public class PlaceOrderPageTests
+    public class PlaceOrderPageTests : PageTests
     {
         /// <summary>
         /// Opens the confirmation with the merchant's tax settings given, and puts the app's back.

@@ -1,4 +1,3 @@
-using IxvoLor.Tests.App;
 using Xunit;
 
 namespace IxvoLor.Tests.Pages
@@ -9,8 +8,7 @@ namespace IxvoLor.Tests.Pages
     /// The purchase page's rules for what the clerk types: a phone of at least 7 digits, a NAUTA
     /// mail account for the mail products, the account PIN where the product asks for one.
     /// </summary>
-    [Collection(AppHostCollection.Name)]
-    public class PurchaseDetailsPageTests
+    public class PurchaseDetailsPageTests : PageTests
     {
         static ProductLoadDetail Open(string extraDetails = null)
         {

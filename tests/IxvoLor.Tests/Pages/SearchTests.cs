@@ -1,6 +1,5 @@
 using System.Linq;
 using System.Windows.Input;
-using IxvoLor.Tests.App;
 using Xamarin.Forms;
 using Xunit;
 
@@ -12,8 +11,7 @@ namespace IxvoLor.Tests.Pages
     /// The product search (J7) and the choice of a destination country (J3) over the terminal's
     /// data: the groups they list, what typing leaves, and the page a tap opens.
     /// </summary>
-    [Collection(AppHostCollection.Name)]
-    public class SearchTests
+    public class SearchTests : PageTests
     {
         static void Type(ICommand command, params string[] keys)
         {

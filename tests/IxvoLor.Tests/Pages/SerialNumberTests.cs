@@ -1,5 +1,4 @@
 using System.Linq;
-using IxvoLor.Tests.App;
 using Xamarin.Forms;
 using Xunit;
 
@@ -7,8 +6,7 @@ namespace IxvoLor.Tests.Pages
 {
     using App = IxvoLor.App;
 
-    [Collection(AppHostCollection.Name)]
-    public class SerialNumberTests
+    public class SerialNumberTests : PageTests
     {
         /// <summary>
         /// J34: on a terminal whose device gives no identifier, the home page offers the serial
