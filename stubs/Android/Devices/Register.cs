@@ -87,7 +87,8 @@ namespace Devices
 	public sealed class Merchant
 	{
 		public string BusinessName { [JavaMember ("GetBusinessName.()Ljava/lang/String;")] get; set; } = "Corner Market";
-		public string Address { [JavaMember ("GetAddress.()Ljava/lang/String;")] get; set; } = "12 Main St, Springfield";
+		/// <summary>The text of the merchant's address object, as the app parses it: "MerchantAddress{address1=..., city=..., ...}".</summary>
+		public string Address { [JavaMember ("GetAddress.()Ljava/lang/String;")] get; set; } = "MerchantAddress{address1=12 Main St, city=Springfield, state=IL, zip=62701, country=US}";
 		public string EmailAddress { [JavaMember ("GetEmailAddress.()Ljava/lang/String;")] get; set; } = "owner@cornermarket.example";
 		public string PhoneNumber { [JavaMember ("GetPhoneNumber.()Ljava/lang/String;")] get; set; } = "555-0100";
 		public bool IsTerminalPlan { [JavaMember ("IsTerminalPlan.()Z")] get; set; }

@@ -173,6 +173,31 @@ namespace IxvoLor.Tests.Droid
         }
 
         [Fact]
+        public void TheRegistersMerchantIsSavedAsALeadWithItsAddress()
+        {
+            var receiver = new CloverMerchantInfoBradcastReceiver();
+            var filter = new IntentFilter(MerchantInfoService.ACTION_SAVE_CLOVER_LEAD);
+            LocalBroadcastManager.GetInstance(DroidDevice.Screen).RegisterReceiver(receiver, filter);
+            IxvoLor.App.Initializer.Preferences.Put(Preference.IsAddedAsLead, false);
+            try
+            {
+                MerchantInfoService.StartService(AppContext, MerchantInfoService.ACTION_SAVE_CLOVER_LEAD);
+                DroidDevice.Run(host.StartedServices.Last());
+
+                // The broadcast comes only after the server took the lead.
+                Assert.True(DroidDevice.Until(() => IxvoLor.App.Initializer.Preferences.Get(Preference.IsAddedAsLead, false)));
+                var state = Newtonsoft.Json.Linq.JObject.Parse(File.ReadAllText(Path.Combine(DroidDevice.Home, "server", "state.json")));
+                var lead = state["Leads"].Last;
+                Assert.Equal(("Corner Market", "12 main st", "springfield", "il", "62701"),
+                    ((string)lead["BusinessName"], (string)lead["Address"], (string)lead["City"], (string)lead["State"], (string)lead["Zip"]));
+            }
+            finally
+            {
+                LocalBroadcastManager.GetInstance(DroidDevice.Screen).UnregisterReceiver(receiver);
+            }
+        }
+
+        [Fact]
         public void APaidRegisterOrderWithPrepaidLinesOpensTheApp()
         {
             DroidDevice.CloseOpenOrder();
