@@ -166,8 +166,10 @@ namespace IxvoLor
         /// <summary>
         /// Brings the terminal's data from the servers: the merchant catalog, the billers, the
         /// products of every type with their groupers, their images, the top sellers; then
-        /// records the update time. Unless forced, a terminal updated today runs again only when
-        /// the update a server asked for is due. showPopups shows each step in a loading dialog.
+        /// records the update time. The silent update (no popups, the one at start) skips a terminal
+        /// updated today unless forced or the update a server asked for is due; the callers that
+        /// show popups (timers, a caller's APPUPDATE) have decided to update. showPopups shows
+        /// each step in a loading dialog.
         /// In demo mode nothing is downloaded. Ends on the home page unless an intent started
         /// the app.
         /// </summary>
@@ -180,7 +182,7 @@ namespace IxvoLor
             }
 
             var updateAsked = DateTime.Now > UpdateDateTime && UpdateDateTime > Merchant.LastUpdate;
-            if (!forceUpdate && Merchant.LastUpdate.Date == DateTime.Today && !updateAsked)
+            if (!forceUpdate && !showPopups && Merchant.LastUpdate.Date == DateTime.Today && !updateAsked)
             {
                 return;
             }

@@ -115,6 +115,9 @@ namespace IxvoLor
             _maxEnabledField = 3;
 
             CarrierName = _carrier?.Name;
+            // The order carries the fee of the documents chosen (one fee per document), so the
+            // current product has no catalogue ID and the order page keeps that fee.
+            App.Initializer.CurrentProduct = new ProductLoadDetail(new Product { Name = product.Name, FeeType = product.FeeType });
             PaymentOptions = new List<Tuple<bool, string>> { new Tuple<bool, string>(false, ""), new Tuple<bool, string>(false, "") };
 
             TitleSize = DependencyService.Get<IFontSize>().GetLargeSize();

@@ -46,9 +46,11 @@ namespace IxvoLor
         public ICommand SelectFieldCommand { get; private set; }
         public ICommand SelectDenominationCommand { get; private set; }
 
-        public ProductLoadDetail(Product product)
+        /// <param name="phone">The account already known (the phone of a plans inquiry), else empty.</param>
+        public ProductLoadDetail(Product product, string phone = "")
         {
             Product = product;
+            _phone = phone ?? string.Empty;
             Denominations = (product.DenominationsList ?? string.Empty)
                 .Split(new[] { '|' }, StringSplitOptions.RemoveEmptyEntries)
                 .Select(d => decimal.Parse(d.Replace("$", "").Trim(), NumberStyles.Number, CultureInfo.InvariantCulture))

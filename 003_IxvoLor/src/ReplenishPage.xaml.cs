@@ -132,7 +132,8 @@ namespace IxvoLor
             _maxEnabledField = 3;
 
             CarrierName = _carrier?.Name;
-            Denominations = new ProductLoadDetail(product).Denominations;
+            App.Initializer.CurrentProduct = new ProductLoadDetail(product);
+            Denominations = App.Initializer.CurrentProduct.Denominations;
 
             TitleSize = DependencyService.Get<IFontSize>().GetLargeSize();
             SubTitleSize = DependencyService.Get<IFontSize>().GetMediumSize();

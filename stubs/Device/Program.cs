@@ -83,7 +83,11 @@ namespace DeviceHost
             Directory.CreateDirectory(Path.Combine(home, ".local", "share"));
             Environment.SetEnvironmentVariable("HOME", home);
             Environment.SetEnvironmentVariable("XDG_DATA_HOME", null);
+            // The app's settings stay in its own folder, whatever folder a caller's environment names.
+            Environment.SetEnvironmentVariable("SIMPLESTORAGE_DIR", null);
             PaperLog.Folder = Path.Combine(data, "paper");
+            // The native printer library (cprinter.so) reads its paper folder from the process environment.
+            setenv("DEVICE_PAPER_DIR", PaperLog.Folder, 1);
             // What the app's process writes to its standard output and error goes to Android's log, not to the
             // screen.
             Display = Console.Out;

@@ -16,6 +16,10 @@ namespace DeviceHost
     {
         readonly Dialogs dialogs;
         readonly List<Shown> shown = new List<Shown>();
+        readonly Dictionary<IxvoLor.CustomWebView, Android.Webkit.WebView> browsers = new Dictionary<IxvoLor.CustomWebView, Android.Webkit.WebView>();
+        readonly HashSet<DatePicker> hooked = new HashSet<DatePicker>();
+        readonly HashSet<DatePicker> opened = new HashSet<DatePicker>();
+        readonly HashSet<Picker> focusables = new HashSet<Picker>();
         Page page;
 
         public Screen(Dialogs dialogs)
@@ -89,7 +93,35 @@ namespace DeviceHost
 
         void Walk(Element element, StringBuilder text, int depth, bool summarized = false)
         {
-            if (element is VisualElement visual && !visual.IsVisible)
+            if (element is DatePicker hidden && hooked.Add(hidden))
+            {
+                // Android opens the date dialog of a focused picker, shown or hidden; the screen shows the
+                // picker until a date is picked.
+                hidden.FocusChangeRequested += (sender, args) =>
+                {
+                    args.Result = true;
+                    if (args.Focus)
+                    {
+                        opened.Add(hidden);
+                    }
+                    else
+                    {
+                        opened.Remove(hidden);
+                    }
+                };
+                hidden.DateSelected += (sender, args) => opened.Remove(hidden);
+            }
+            if (element is Picker focusable && focusables.Add(focusable))
+            {
+                // Android opens the dialog of a focused picker: the picker keeps the focus while its
+                // dialog is open, and loses it when an option is picked.
+                focusable.FocusChangeRequested += (sender, args) =>
+                {
+                    args.Result = true;
+                    focusable.SetValueFromRenderer(VisualElement.IsFocusedPropertyKey, args.Focus);
+                };
+            }
+            if (element is VisualElement visual && !visual.IsVisible && !(element is DatePicker open && opened.Contains(open)))
             {
                 return;
             }
@@ -157,6 +189,15 @@ namespace DeviceHost
                 case WebView web:
                     Add(text, depth, "web", (web.Source as UrlWebViewSource)?.Url ?? "", null);
                     return;
+                case IxvoLor.CustomWebView custom:
+                    // Each link of the page its renderer's web view shows, to touch.
+                    var browser = Rendered(custom);
+                    foreach (var link in browser.Links)
+                    {
+                        var address = link.Value;
+                        Add(text, depth, "link", link.Key, () => browser.Touch(address));
+                    }
+                    return;
                 case Page child when child != page:
                     return;
             }
@@ -193,6 +234,7 @@ namespace DeviceHost
                         var cell = group[i];
                         int groupIndex = g, index = i;
                         Add(text, depth, "item", CellText(cell), () => controller.NotifyRowTapped(groupIndex, index, cell));
+                        CellTaps(cell, text, depth + 1);
                     }
                 }
             }
@@ -203,12 +245,64 @@ namespace DeviceHost
                     var cell = items[i];
                     var index = i;
                     Add(text, depth, "item", CellText(cell), () => controller.NotifyRowTapped(index, cell));
+                    CellTaps(cell, text, depth + 1);
                 }
             }
             if (list.Footer is View footer)
             {
                 Walk(footer, text, depth);
             }
+        }
+
+        /// <summary>
+        /// A part of a row that takes its own tap (a remove icon) gets a line of its own under the row.
+        /// </summary>
+        void CellTaps(Cell cell, StringBuilder text, int depth)
+        {
+            if (cell is ViewCell viewCell && viewCell.View != null)
+            {
+                foreach (var part in Tappables(viewCell.View))
+                {
+                    Add(text, depth, "tap", string.Join(" | ", Texts(part)), Tapper(part));
+                }
+            }
+        }
+
+        static IEnumerable<View> Tappables(Element element)
+        {
+            if (element is VisualElement visual && !visual.IsVisible)
+            {
+                yield break;
+            }
+            if (element is View view && Tapper(view) != null)
+            {
+                yield return view;
+                yield break;
+            }
+            foreach (var child in element.LogicalChildren)
+            {
+                foreach (var part in Tappables(child))
+                {
+                    yield return part;
+                }
+            }
+        }
+
+        /// <summary>
+        /// The native web view of the renderer the app exports for its web view, made once when the view is
+        /// first on screen (the renderer then loads the page), as the platform does.
+        /// </summary>
+        Android.Webkit.WebView Rendered(IxvoLor.CustomWebView view)
+        {
+            if (!browsers.TryGetValue(view, out var browser))
+            {
+                var exported = view.GetType().Assembly.GetCustomAttributesData()
+                    .First(a => a.AttributeType == typeof(ExportRendererAttribute) && (System.Type)a.ConstructorArguments[0].Value == view.GetType());
+                var renderer = Activator.CreateInstance((System.Type)exported.ConstructorArguments[1].Value);
+                renderer.GetType().GetMethod("SetElement").Invoke(renderer, new object[] { view });
+                browser = browsers[view] = (Android.Webkit.WebView)renderer.GetType().GetProperty("Control").GetValue(renderer);
+            }
+            return browser;
         }
 
         static string CellText(Cell cell)
@@ -406,6 +500,7 @@ namespace DeviceHost
                     return "the picker has no option " + choice;
                 }
                 picker.SelectedIndex = choice.Value - 1;
+                picker.SetValueFromRenderer(VisualElement.IsFocusedPropertyKey, false);
                 return null;
             }
             return Tap(number);

@@ -24,6 +24,7 @@ namespace Server
             app.MapGet("/api/products/activegroupers", (HttpRequest r) => Locked(store, () => Groupers(store, r.Query["merchantId"])));
             app.MapGet("/api/images/{name}", (string name) => Results.File(Images.Png(name), "image/png"));
             app.MapGet("/logos/TicketLogo.bmp", () => Results.File(Images.Logo(), "image/bmp"));
+            app.MapGet("/promotions/", () => Results.Content(Promotions(store), "text/html"));
             app.MapMethods("/api/billpayment", new[] { "GET", "POST" }, () => Locked(store, () => BillPayment(store)));
             app.MapPost("/token", async (HttpRequest r) =>
             {
@@ -142,6 +143,16 @@ namespace Server
             var codes = store.Seed.SalesIndex.Concat(sold.Keys.Where(c => !store.Seed.SalesIndex.Contains(c))).ToList();
             return Ok(codes.OrderByDescending(c => sold.GetValueOrDefault(c)).ThenBy(codes.IndexOf)
                 .Select((c, i) => new { Index = i + 1, ProductName = store.Product(c).Name, ProductCode = c }).ToList());
+        }
+
+        /// <summary>
+        /// The promotions site: one image link per promoted product, to "start/#" and its code (the site's
+        /// script loads that address when the image is touched). Not every merchant has every promoted product.
+        /// </summary>
+        static string Promotions(Store store)
+        {
+            return "<html><body>" + string.Concat(store.Seed.Promotions.Select(p =>
+                $"<a href=\"start/#{p.Key}\"><img src=\"/api/images/{p.Key}.png\" alt=\"{WebUtility.HtmlEncode(p.Value)}\"></a>")) + "</body></html>";
         }
 
         static IResult Groupers(Store store, string merchantId)

@@ -20,6 +20,7 @@ namespace Server
         public List<SeedProduct> Products { get; set; }
         public List<Grouper> Groupers { get; set; }
         public List<string> SalesIndex { get; set; }
+        public Dictionary<string, string> Promotions { get; set; }
         public Dictionary<string, List<string>> PlansByZip { get; set; }
         public List<Transponder> Transponders { get; set; }
         public List<TollDocumentRow> TollDocuments { get; set; }

@@ -1,0 +1,211 @@
+using System;
+using System.Collections.Generic;
+using System.IO;
+using System.Linq;
+using Devices;
+using IxvoLor.Tests.DeviceHost;
+using IxvoLor.Tests.Pages;
+using Xamarin.Forms;
+using Xamarin.Forms.Internals;
+using Xunit;
+
+namespace IxvoLor.Tests.Jobs
+{
+    using App = IxvoLor.App;
+
+    public class AdminJobsTests : PageTests
+    {
+        /// <summary>
+        /// J21–J23: the merchant password on the home page's Administration opens the settings as
+        /// administrator; the information shows the postpaid billing with its invoices, and a
+        /// start date picked three weeks back lists the invoice of that range.
+        /// </summary>
+        [Fact]
+        public void TheMerchantPasswordOpensAdministrationWithBillingAndInvoices() => PageHost.Run(app =>
+        {
+            PageHost.Open(new HomePage());
+            Press(Application.Current.MainPage, "Administration");
+            PageHost.Settle();
+            var authorization = Application.Current.MainPage.Navigation.ModalStack.Last();
+            foreach (var key in "7410")
+            {
+                Press(authorization, key.ToString());
+            }
+            Press(authorization, "CONTINUE");
+            PageHost.RunUntil(() => Application.Current.MainPage is SettingsPage);
+            Assert.Null(((SettingsPage)Application.Current.MainPage).CashierNumber);
+
+            Press(Application.Current.MainPage, "Information");
+            Shows(Application.Current.MainPage, "$5,000.00");
+            Press(Application.Current.MainPage, "Invoices");
+            var invoices = (MerchantInvoicesPage)Application.Current.MainPage;
+            PageHost.Settle();
+            PageHost.RunUntil(() => !invoices.FindByName<ActivityIndicator>("ivoicesLoading").IsRunning);
+            Assert.DoesNotContain("# 50121", PageHost.Open(invoices));
+            var start = invoices.FindByName<Label>("startDate");
+            start.GestureRecognizers.OfType<TapGestureRecognizer>().Single().SendTapped(start);
+            invoices.FindByName<DatePicker>("datePicker").Date = DateTime.Today.AddDays(-21);
+            Shows(invoices, "# 50121");
+        });
+
+        /// <summary>
+        /// J24: today's sales report from the web services, printed on the register's printer.
+        /// </summary>
+        [Fact]
+        public void TodaysSalesReportPrintsOnTheNativePrinter() => PageHost.Run(app =>
+        {
+            var reports = new ReportsPage("");
+            PageHost.Open(reports);
+            Press(reports, "Today");
+            PageHost.RunUntil(() => reports.FindByName<Label>("labelReport").Text?.Length > 0);
+            var before = PaperLog.Read("cprinter").Length;
+            Press(reports, "Print");
+            PageHost.Settle();
+            Assert.StartsWith("SALES REPORT\nCORNER MARKET\nMID: 834  TID: 10076116", PaperLog.Read("cprinter").Substring(before));
+        });
+
+        /// <summary>
+        /// J25 and J21: a cashier added on the keypads logs in to a cashier's administration; once
+        /// removed, the number is refused as a cashier.
+        /// </summary>
+        [Fact]
+        public void AnAddedCashierIsKnownUntilRemoved() => PageHost.Run(app =>
+        {
+            MessagingCenter.Subscribe<Page, AlertArguments>(this, Page.AlertSignalName, (page, args) => args.SetResult(true));
+            try
+            {
+                var cashiers = new CashiersPage(App.Initializer.Database) { IsPlatformEnabled = true };
+                PageHost.Open(cashiers);
+                foreach (var key in "4321")
+                {
+                    Press(cashiers, key.ToString());
+                }
+                Press(cashiers, " Next ");
+                foreach (var key in "ANA")
+                {
+                    Press(cashiers, key.ToString());
+                }
+                Press(cashiers, " Add Cashier ");
+                PageHost.Settle();
+                Assert.Equal("ANA", App.Initializer.Database.GetCashier("4321")?.Name);
+
+                Press(cashiers, "Remove");
+                PageHost.Settle();
+                Assert.Null(App.Initializer.Database.GetCashier("4321"));
+            }
+            finally
+            {
+                MessagingCenter.Unsubscribe<Page, AlertArguments>(this, Page.AlertSignalName);
+            }
+        });
+
+        /// <summary>
+        /// J28 and J29: with sales tax applied, the tax button opens the rate keypad, and Done stores
+        /// the new rate on the merchant, shown back on the settings.
+        /// </summary>
+        [Fact]
+        public void TheTaxRateKeypadStoresTheMerchantsRate() => PageHost.Run(app =>
+        {
+            var merchant = App.Initializer.Merchant;
+            var tax = merchant.Tax;
+            try
+            {
+                var settings = new AdditionalSettings();
+                PageHost.Open(settings);
+                settings.ApplySalesTax = true;
+                Assert.True(App.Initializer.ApplyTaxRate);
+                Press(settings, tax.ToString("n2") + " %");
+                var keypad = Application.Current.MainPage;
+                Assert.IsType<FeesAndTaxesConfigPage>(keypad);
+                foreach (var key in new[] { "CLR", "8", "2", "5" })
+                {
+                    Press(keypad, key);
+                }
+                Press(keypad, "Done");
+                PageHost.Settle();
+
+                Assert.Equal(8.25m, App.Initializer.Database.GetMerchantDetails().Tax);
+                Assert.Contains("8.25 %", PageHost.Open(Application.Current.MainPage));
+            }
+            finally
+            {
+                merchant.Tax = tax;
+                App.Initializer.Database.SaveMerchantDetails(merchant);
+                App.Initializer.Preferences.Put(Preference.ApplySalesTax, false);
+            }
+        });
+
+        /// <summary>
+        /// Waits until the page shows text, as its answer from the web services comes in.
+        /// </summary>
+        static void Shows(Page page, string text)
+        {
+            PageHost.RunUntil(() => PageHost.Open(page).Contains(text));
+        }
+
+        static void Press(Element root, string text)
+        {
+            var button = Buttons(root).FirstOrDefault(b => b.Text == text && b.IsEnabled);
+            Assert.True(button != null, "no button " + text);
+            button.SendClicked();
+        }
+
+        static IEnumerable<Button> Buttons(Element element)
+        {
+            if (element is VisualElement view && !view.IsVisible)
+            {
+                yield break;
+            }
+            if (element is Button button)
+            {
+                yield return button;
+            }
+            foreach (var child in ((IElementController)element).LogicalChildren)
+            {
+                foreach (var found in Buttons(child))
+                {
+                    yield return found;
+                }
+            }
+        }
+    }
+
+    /// <summary>
+    /// J13, J14 and J18 on the register, through the device program: pending orders removed or paid
+    /// on the register and released, and a sale paid on the register's own order screen, released
+    /// by its payment-processed broadcast.
+    /// </summary>
+    public class RegisterReleaseTests : IClassFixture<StartedDevice>
+    {
+        readonly StartedDevice device;
+
+        public RegisterReleaseTests(StartedDevice device)
+        {
+            this.device = device;
+        }
+
+        string[] Receipts()
+        {
+            var paper = Path.Combine(device.Data, "paper", "register.txt");
+            return File.Exists(paper) ? File.ReadAllLines(paper) : new string[0];
+        }
+
+        const string Sale = "tap 7\npick 3\ntype 3 3055551234\ntap 6\ntap 11\ntap 8\n";
+
+        [Fact]
+        public void PendingOrdersAreRemovedOrPaidAndReleasedOnTheRegister()
+        {
+            // Two sales left unpaid at the register; the first is removed, the other paid and released.
+            var screen = device.Run("--register terminal",
+                Sale + "answer cancel\ntap 3\n" + Sale + "answer cancel\ntap 3\ntap 4\ntap 5\npick 4\ntap 9\ntap 12\nanswer ok\npaper register\nquit");
+            var pending = screen.Substring(screen.LastIndexOf("> tap 5", StringComparison.Ordinal));
+            Assert.Single(pending.Substring(0, pending.IndexOf("> pick 4", StringComparison.Ordinal)).Split('\n'), l => l.Contains("[item] ATT PREPAID REFILL"));
+            Assert.Contains("Your order has been successfully completed.", screen);
+            Assert.Single(Receipts(), l => l.StartsWith("ORDER: "));
+
+            // J18: on a till, the register's payment of its order releases the prepaid item.
+            screen = device.Run("--reset --register till", Sale + "answer ok\nshow\nquit");
+            Assert.True(Receipts().Count(l => l.StartsWith("ORDER: ")) == 1, screen);
+        }
+    }
+}
