@@ -145,28 +145,9 @@ namespace IxvoLor.Tests.Jobs
 
         static void Press(Element root, string text)
         {
-            var button = Buttons(root).FirstOrDefault(b => b.Text == text && b.IsEnabled);
+            var button = PageHost.Buttons(root).FirstOrDefault(b => b.Text == text && b.IsEnabled);
             Assert.True(button != null, "no button " + text);
             button.SendClicked();
-        }
-
-        static IEnumerable<Button> Buttons(Element element)
-        {
-            if (element is VisualElement view && !view.IsVisible)
-            {
-                yield break;
-            }
-            if (element is Button button)
-            {
-                yield return button;
-            }
-            foreach (var child in ((IElementController)element).LogicalChildren)
-            {
-                foreach (var found in Buttons(child))
-                {
-                    yield return found;
-                }
-            }
         }
     }
 

@@ -89,7 +89,7 @@ namespace IxvoLor.Tests.Jobs
         {
             foreach (var press in presses)
             {
-                var buttons = Buttons(page).Where(b => b.IsEnabled).ToList();
+                var buttons = PageHost.Buttons(page).Where(b => b.IsEnabled).ToList();
                 var button = buttons.FirstOrDefault(b => b.Text?.Trim() == press) ?? buttons.FirstOrDefault(b => b.Text?.StartsWith(press) == true);
                 if (button != null)
                 {
@@ -102,25 +102,6 @@ namespace IxvoLor.Tests.Jobs
                     var found = buttons.FirstOrDefault(b => b.Text == key.ToString());
                     Assert.True(found != null, "no key " + key);
                     found.SendClicked();
-                }
-            }
-        }
-
-        static IEnumerable<Button> Buttons(Element element)
-        {
-            if (element is VisualElement view && !view.IsVisible)
-            {
-                yield break;
-            }
-            if (element is Button button)
-            {
-                yield return button;
-            }
-            foreach (var child in ((IElementController)element).LogicalChildren)
-            {
-                foreach (var found in Buttons(child))
-                {
-                    yield return found;
                 }
             }
         }

@@ -118,6 +118,28 @@ namespace IxvoLor.Tests.Pages
         /// Shows the page as the app does, lets it appear and run what it posts, and returns the
         /// texts on it (labels, buttons, entries, list rows, titles), the visible ones only.
         /// </summary>
+        /// <summary>
+        /// The visible buttons under an element, in the order a person sees them.
+        /// </summary>
+        public static IEnumerable<Button> Buttons(Element element)
+        {
+            if (element is VisualElement view && !view.IsVisible)
+            {
+                yield break;
+            }
+            if (element is Button button)
+            {
+                yield return button;
+            }
+            foreach (var child in ((IElementController)element).LogicalChildren)
+            {
+                foreach (var found in Buttons(child))
+                {
+                    yield return found;
+                }
+            }
+        }
+
         public static List<string> Open(Page page)
         {
             var shown = Application.Current.MainPage;
