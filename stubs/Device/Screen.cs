@@ -477,7 +477,14 @@ namespace DeviceHost
             var keys = shown.Where(s => s.Field is Button).ToList();
             foreach (var character in value)
             {
-                var key = keys.FirstOrDefault(k => string.Equals(((Button)k.Field).Text?.Trim(), character.ToString(), StringComparison.OrdinalIgnoreCase));
+                var label = character == ' ' ? "SPC" : character.ToString();
+                var key = Key(keys, label);
+                if (key?.Tap == null)
+                {
+                    // An alphanumeric keypad shows letters or digits at a time: its face is switched once.
+                    (Key(keys, "1+*") ?? Key(keys, "Abc."))?.Tap?.Invoke();
+                    key = Key(keys, label);
+                }
                 if (key?.Tap == null)
                 {
                     return "no key \"" + character + "\" on the screen";
@@ -485,6 +492,11 @@ namespace DeviceHost
                 key.Tap();
             }
             return null;
+        }
+
+        static Shown Key(List<Shown> keys, string label)
+        {
+            return keys.FirstOrDefault(k => string.Equals(((Button)k.Field).Text?.Trim(), label, StringComparison.OrdinalIgnoreCase));
         }
 
         /// <summary>
