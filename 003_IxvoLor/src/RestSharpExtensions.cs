@@ -5,12 +5,12 @@ namespace IxvoLor
     public static class RestSharpExtensions
     {
         /// <summary>
-        /// True when the request completed and the server answered with a 2xx status.
+        /// True when the request completed and the server answered with a 2xx status: RestSharp's
+        /// own IRestResponse.IsSuccessful, which the app's code calls as a method.
         /// </summary>
         public static bool IsSuccessful(this IRestResponse response)
         {
-            return response.ResponseStatus == ResponseStatus.Completed
-                   && (int)response.StatusCode >= 200 && (int)response.StatusCode <= 299;
+            return response.IsSuccessful;
         }
 
         /// <summary>

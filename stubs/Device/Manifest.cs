@@ -13,10 +13,6 @@ namespace DeviceHost
 {
     sealed class Manifest
     {
-        const string ActionMain = "android.intent.action.MAIN";
-        const string CategoryLauncher = "android.intent.category.LAUNCHER";
-        const string CategoryDefault = "android.intent.category.DEFAULT";
-
         Manifest(Assembly app)
         {
             var types = app.GetTypes();
@@ -29,7 +25,7 @@ namespace DeviceHost
                 {
                     if (activity.MainLauncher)
                     {
-                        filters.Add(new IntentFilterAttribute(new[] { ActionMain }) { Categories = new[] { CategoryLauncher } });
+                        filters.Add(new IntentFilterAttribute(new[] { Intent.ActionMain }) { Categories = new[] { Intent.CategoryLauncher } });
                     }
                     Activities.Add(new Component(type, activity.Name, filters) { NoHistory = activity.NoHistory });
                 }
@@ -64,8 +60,8 @@ namespace DeviceHost
         /// </summary>
         public static Intent LauncherIntent()
         {
-            var intent = new Intent(ActionMain);
-            intent.AddCategory(CategoryLauncher);
+            var intent = new Intent(Intent.ActionMain);
+            intent.AddCategory(Intent.CategoryLauncher);
             return intent;
         }
 
@@ -81,9 +77,9 @@ namespace DeviceHost
                 return components.FirstOrDefault(c => c.Type == intent.Component.Type || c.Name == intent.Component.ClassName);
             }
             var categories = intent.Categories?.ToList() ?? new List<string>();
-            if (activity && !categories.Contains(CategoryLauncher))
+            if (activity && !categories.Contains(Intent.CategoryLauncher))
             {
-                categories.Add(CategoryDefault);
+                categories.Add(Intent.CategoryDefault);
             }
             return components.FirstOrDefault(c => c.Filters.Any(f => f.Actions.Contains(intent.Action)
                 && categories.All(category => f.Categories?.Contains(category) ?? false)));

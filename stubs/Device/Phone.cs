@@ -401,12 +401,13 @@ namespace DeviceHost
         /// </summary>
         RegisterScreen Register(Intent intent)
         {
-            var amount = intent.GetLongExtra(ExtraAmount, 0) / 100m;
+            var cents = intent.GetLongExtra(ExtraAmount, 0);
+            var amount = cents / 100m;
             switch (intent.Action)
             {
                 case ActionManualPay:
                     return new RegisterScreen("Manual pay", () => "  Amount: " + amount.ToString("C", Dollars) + "\n", "paid",
-                        () => (Result.Ok, Devices.Register.Current.ManualPayment((long)(amount * 100))));
+                        () => (Result.Ok, Devices.Register.Current.ManualPayment(cents)));
                 case ActionManualRefund:
                     return new RegisterScreen("Manual refund", () => "  Amount: " + amount.ToString("C", Dollars) + "\n", "refunded", () => (Result.Ok, null));
                 case ActionStartRegister:

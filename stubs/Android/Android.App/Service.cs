@@ -1,5 +1,6 @@
 // Stand-in for Mono.Android's Android.App.Service and IntentService; the device host runs them through the public
-// Perform* bridges (the On* members are protected, as in Android).
+// Perform* bridges, as it runs an Activity (OnHandleIntent is protected, as in Android; OnCreate and OnDestroy are
+// public there).
 using System;
 using Android.Content;
 using Android.Runtime;

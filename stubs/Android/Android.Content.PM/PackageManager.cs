@@ -29,7 +29,7 @@ namespace Android.Content.PM
 		/// <summary>The package's launcher activity, as the device host resolves it; null when there is none.</summary>
 		public Intent GetLaunchIntentForPackage (string packageName)
 		{
-			var intent = new Intent (Intent.ActionMain).AddCategory ("android.intent.category.LAUNCHER").SetPackage (packageName);
+			var intent = new Intent (Intent.ActionMain).AddCategory (Intent.CategoryLauncher).SetPackage (packageName);
 			intent.Component = ResolveActivity (intent);
 			return intent.Component == null ? null : intent;
 		}

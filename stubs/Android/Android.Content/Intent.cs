@@ -12,6 +12,8 @@ namespace Android.Content
 	public partial class Intent
 	{
 		public const string ActionMain = "android.intent.action.MAIN";
+		public const string CategoryLauncher = "android.intent.category.LAUNCHER";
+		public const string CategoryDefault = "android.intent.category.DEFAULT";
 
 		public Intent (string action)
 		{

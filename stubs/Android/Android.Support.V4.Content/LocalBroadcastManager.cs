@@ -12,17 +12,14 @@ namespace Android.Support.V4.Content
 	[Register ("android/support/v4/content/LocalBroadcastManager", DoNotGenerateAcw = true)]
 	public sealed class LocalBroadcastManager : Java.Lang.Object
 	{
-		static LocalBroadcastManager instance;
+		static readonly LocalBroadcastManager instance = new LocalBroadcastManager ();
 		readonly List<(BroadcastReceiver Receiver, IntentFilter Filter)> receivers = new List<(BroadcastReceiver, IntentFilter)> ();
+
 		LocalBroadcastManager ()
 		{
 		}
 
-		public static LocalBroadcastManager GetInstance (Context context)
-		{
-			lock (typeof (LocalBroadcastManager))
-				return instance ??= new LocalBroadcastManager ();
-		}
+		public static LocalBroadcastManager GetInstance (Context context) => instance;
 
 		public void RegisterReceiver (BroadcastReceiver receiver, IntentFilter filter)
 		{

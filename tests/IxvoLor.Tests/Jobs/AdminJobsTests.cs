@@ -24,20 +24,20 @@ namespace IxvoLor.Tests.Jobs
         public void TheMerchantPasswordOpensAdministrationWithBillingAndInvoices() => PageHost.Run(app =>
         {
             PageHost.Open(new HomePage());
-            Press(Application.Current.MainPage, "Administration");
+            PageHost.Press(Application.Current.MainPage, "Administration");
             PageHost.Settle();
             var authorization = Application.Current.MainPage.Navigation.ModalStack.Last();
             foreach (var key in "7410")
             {
-                Press(authorization, key.ToString());
+                PageHost.Press(authorization, key.ToString());
             }
-            Press(authorization, "CONTINUE");
+            PageHost.Press(authorization, "CONTINUE");
             PageHost.RunUntil(() => Application.Current.MainPage is SettingsPage);
             Assert.Null(((SettingsPage)Application.Current.MainPage).CashierNumber);
 
-            Press(Application.Current.MainPage, "Information");
-            Shows(Application.Current.MainPage, "$5,000.00");
-            Press(Application.Current.MainPage, "Invoices");
+            PageHost.Press(Application.Current.MainPage, "Information");
+            PageHost.Shows(Application.Current.MainPage, "$5,000.00");
+            PageHost.Press(Application.Current.MainPage, "Invoices");
             var invoices = (MerchantInvoicesPage)Application.Current.MainPage;
             PageHost.Settle();
             PageHost.RunUntil(() => !invoices.FindByName<ActivityIndicator>("ivoicesLoading").IsRunning);
@@ -45,7 +45,7 @@ namespace IxvoLor.Tests.Jobs
             var start = invoices.FindByName<Label>("startDate");
             start.GestureRecognizers.OfType<TapGestureRecognizer>().Single().SendTapped(start);
             invoices.FindByName<DatePicker>("datePicker").Date = DateTime.Today.AddDays(-21);
-            Shows(invoices, "# 50121");
+            PageHost.Shows(invoices, "# 50121");
         });
 
         /// <summary>
@@ -56,10 +56,10 @@ namespace IxvoLor.Tests.Jobs
         {
             var reports = new ReportsPage("");
             PageHost.Open(reports);
-            Press(reports, "Today");
+            PageHost.Press(reports, "Today");
             PageHost.RunUntil(() => reports.FindByName<Label>("labelReport").Text?.Length > 0);
             var before = PaperLog.Read("cprinter").Length;
-            Press(reports, "Print");
+            PageHost.Press(reports, "Print");
             PageHost.Settle();
             Assert.StartsWith("SALES REPORT\nCORNER MARKET\nMID: 834  TID: 10076116", PaperLog.Read("cprinter").Substring(before));
         });
@@ -78,18 +78,18 @@ namespace IxvoLor.Tests.Jobs
                 PageHost.Open(cashiers);
                 foreach (var key in "4321")
                 {
-                    Press(cashiers, key.ToString());
+                    PageHost.Press(cashiers, key.ToString());
                 }
-                Press(cashiers, " Next ");
+                PageHost.Press(cashiers, " Next ");
                 foreach (var key in "ANA")
                 {
-                    Press(cashiers, key.ToString());
+                    PageHost.Press(cashiers, key.ToString());
                 }
-                Press(cashiers, " Add Cashier ");
+                PageHost.Press(cashiers, " Add Cashier ");
                 PageHost.Settle();
                 Assert.Equal("ANA", App.Initializer.Database.GetCashier("4321")?.Name);
 
-                Press(cashiers, "Remove");
+                PageHost.Press(cashiers, "Remove");
                 PageHost.Settle();
                 Assert.Null(App.Initializer.Database.GetCashier("4321"));
             }
@@ -114,14 +114,14 @@ namespace IxvoLor.Tests.Jobs
                 PageHost.Open(settings);
                 settings.ApplySalesTax = true;
                 Assert.True(App.Initializer.ApplyTaxRate);
-                Press(settings, tax.ToString("n2") + " %");
+                PageHost.Press(settings, tax.ToString("n2") + " %");
                 var keypad = Application.Current.MainPage;
                 Assert.IsType<FeesAndTaxesConfigPage>(keypad);
                 foreach (var key in new[] { "CLR", "8", "2", "5" })
                 {
-                    Press(keypad, key);
+                    PageHost.Press(keypad, key);
                 }
-                Press(keypad, "Done");
+                PageHost.Press(keypad, "Done");
                 PageHost.Settle();
 
                 Assert.Equal(8.25m, App.Initializer.Database.GetMerchantDetails().Tax);
@@ -135,20 +135,6 @@ namespace IxvoLor.Tests.Jobs
             }
         });
 
-        /// <summary>
-        /// Waits until the page shows text, as its answer from the web services comes in.
-        /// </summary>
-        static void Shows(Page page, string text)
-        {
-            PageHost.RunUntil(() => PageHost.Open(page).Contains(text));
-        }
-
-        static void Press(Element root, string text)
-        {
-            var button = PageHost.Buttons(root).FirstOrDefault(b => b.Text == text && b.IsEnabled);
-            Assert.True(button != null, "no button " + text);
-            button.SendClicked();
-        }
     }
 
     /// <summary>

@@ -36,14 +36,14 @@ namespace IxvoLor.Tests.Jobs
             var replenish = new ReplenishPage(db, App.Initializer.TimeoutTimer, db.GetProductByCode("305001"));
             PageHost.Open(replenish);
             Keys(replenish, "1234567890", "Next", "1234567890", "Next");
-            PageHost.RunUntil(() => PageHost.Open(replenish).Contains("$12.40"));
+            PageHost.Shows(replenish, "$12.40");
             Keys(replenish, "$20.00", "Replenish");
             Assert.Equal(21.50m, Assert.IsType<PlaceOrderPage>(Application.Current.MainPage).AmountWithTax);
 
             var documents = new PayDocumentPage(db, App.Initializer.TimeoutTimer, db.GetProductByCode("305002"));
             PageHost.Open(documents);
             Keys(documents, "1+*", "1000001", "Next", "1000001", "Next", "Abc.", "ABC", "1+*", "123", "Get Documents");
-            PageHost.RunUntil(() => PageHost.Open(documents).Contains("Select an Option to Pay"));
+            PageHost.Shows(documents, "Select an Option to Pay");
             Keys(documents, "Pay ALL (2) Pending Documents", "PAY");
             Assert.Equal(43.25m, Assert.IsType<PlaceOrderPage>(Application.Current.MainPage).AmountWithTax);
         }

@@ -3,6 +3,7 @@ using System.Collections;
 using System.Collections.Generic;
 using System.Diagnostics;
 using System.Globalization;
+using System.Linq;
 using System.Runtime.ExceptionServices;
 using System.Threading;
 using IxvoLor.Tests.App;
@@ -115,10 +116,6 @@ namespace IxvoLor.Tests.Pages
         }
 
         /// <summary>
-        /// Shows the page as the app does, lets it appear and run what it posts, and returns the
-        /// texts on it (labels, buttons, entries, list rows, titles), the visible ones only.
-        /// </summary>
-        /// <summary>
         /// The visible buttons under an element, in the order a person sees them.
         /// </summary>
         public static IEnumerable<Button> Buttons(Element element)
@@ -140,6 +137,28 @@ namespace IxvoLor.Tests.Pages
             }
         }
 
+        /// <summary>
+        /// Presses the enabled visible button with this text.
+        /// </summary>
+        public static void Press(Element root, string text)
+        {
+            var button = Buttons(root).FirstOrDefault(b => b.Text == text && b.IsEnabled);
+            Assert.True(button != null, "no button " + text);
+            button.SendClicked();
+        }
+
+        /// <summary>
+        /// Waits until the page shows text, as its answer from the web services comes in.
+        /// </summary>
+        public static void Shows(Page page, string text)
+        {
+            RunUntil(() => Open(page).Contains(text));
+        }
+
+        /// <summary>
+        /// Shows the page as the app does, lets it appear and run what it posts, and returns the
+        /// texts on it (labels, buttons, entries, list rows, titles), the visible ones only.
+        /// </summary>
         public static List<string> Open(Page page)
         {
             var shown = Application.Current.MainPage;
@@ -151,6 +170,14 @@ namespace IxvoLor.Tests.Pages
             page.SendAppearing();
             page.Layout(new Rectangle(0, 0, App.ScreenWidth, App.ScreenHeight));
             Settle();
+            return Texts(page);
+        }
+
+        /// <summary>
+        /// The texts on a page that is shown, the visible ones only.
+        /// </summary>
+        public static List<string> Texts(Page page)
+        {
             var texts = new List<string>();
             Collect(page, texts);
             return texts;

@@ -82,7 +82,16 @@ namespace IxvoLor.Tests.Pages
             {
                 try
                 {
-                    var texts = PageHost.Open(open());
+                    var page = open();
+                    var texts = PageHost.Open(page);
+                    try
+                    {
+                        // A page that loads its data off the main thread shows it a moment later.
+                        PageHost.RunUntil(() => shows.All((texts = PageHost.Texts(page)).Contains));
+                    }
+                    catch (TimeoutException)
+                    {
+                    }
                     var missing = shows.Where(s => !texts.Contains(s)).ToList();
                     if (missing.Count > 0)
                     {

@@ -22,6 +22,21 @@ namespace IxvoLor.Tests.Pages
             }
         }
 
+        /// <summary>
+        /// Waits until the page shows what a filter off the main thread leaves; the asserts that
+        /// follow say what is wrong when it never does.
+        /// </summary>
+        static void Until(System.Func<bool> shown)
+        {
+            try
+            {
+                PageHost.RunUntil(shown);
+            }
+            catch (System.TimeoutException)
+            {
+            }
+        }
+
         static Page Tap(ListView list, object item, System.Action<object, ItemTappedEventArgs> onItemSelected)
         {
             list.SelectedItem = item;
@@ -35,19 +50,27 @@ namespace IxvoLor.Tests.Pages
         {
             var page = new GeneralSearchPage("", App.Initializer.TimeoutTimer);
             PageHost.Open(page);
+            Until(() => page.ProductsGrouped?.Count == 7 && !page.IsSearching);
             string[] Names(string category) => page.ProductsGrouped.Single(g => g.Key == category).Select(p => p.Name).ToArray();
+            // The filter runs off the main thread and may take longer than a settle on a busy machine.
+            void Search(ICommand command, params string[] keys)
+            {
+                Type(command, keys);
+                PageHost.RunUntil(() => !page.IsSearching);
+                PageHost.Settle();
+            }
 
             Assert.Equal(new[] { "Pin Cards", "Wireless TopUp", "Bills", "International TopUp", "Others", "Tolls", "Pinless Cards" }, page.ProductsGrouped.Select(g => g.Key));
             Assert.Equal(new[] { "CAPITAL ONE CARD", "COMCAST XFINITY", "FLORIDA POWER AND LIGHT", "MIAMI WATER AND SEWER" }, Names("Bills"));
             Assert.Equal(new[] { "CLARO GUATEMALA", "TELCEL" }, Names("International TopUp"));
 
-            Type(page.AddCharCommand, "S", "U");
+            Search(page.AddCharCommand, "S", "U");
             Assert.Equal("Tolls", page.ProductsGrouped.Single().Key);
             Assert.Equal(new[] { "SUNPASS DOCUMENT PAYMENT", "SUNPASS REPLENISHMENT" }, Names("Tolls"));
-            Type(page.AddCharCommand, "X");
+            Search(page.AddCharCommand, "X");
             Assert.Empty(page.ProductsGrouped);
             Assert.Equal("No Products Found", page.FindByName<Label>("labelLoading").Text);
-            Type(page.DeleteCharCommand, "CLR");
+            Search(page.DeleteCharCommand, "CLR");
             Assert.Equal(7, page.ProductsGrouped.Count);
 
             var list = page.FindByName<ListView>("listProducts");
@@ -62,12 +85,15 @@ namespace IxvoLor.Tests.Pages
         {
             var page = new SelectCountryPage(App.Initializer.TimeoutTimer);
             PageHost.Open(page);
+            Until(() => page.CountriesGrouped?.Count() == 3);
             Country Named(string name) => page.CountriesGrouped.SelectMany(g => g).Single(c => c.Name == name);
 
             Assert.Equal(new[] { "G", "M", "U" }, page.CountriesGrouped.Select(g => g.Key));
             Type(page.AddCharCommand, "M", "E");
+            Until(() => page.CountriesGrouped.Count() == 1);
             Assert.Equal(new[] { "Mexico" }, page.CountriesGrouped.SelectMany(g => g).Select(c => c.Name));
             Type(page.DeleteCharCommand, "DEL", "DEL");
+            Until(() => page.CountriesGrouped.Count() == 3);
             Assert.Equal(3, page.CountriesGrouped.Count());
 
             // Several products list them; a single product opens it, a single grouper lists its products.
