@@ -69,7 +69,7 @@ namespace IxvoLor
             }
         }
 
-        private void ProcessStartIntent(string productCommand)
+        internal void ProcessStartIntent(string productCommand)
         {
             switch (productCommand.ToUpper())
             {

@@ -171,7 +171,7 @@ namespace IxvoLor
         /// show popups (timers, a caller's APPUPDATE) have decided to update. showPopups shows
         /// each step in a loading dialog.
         /// In demo mode nothing is downloaded. Ends on the home page unless an intent started
-        /// the app.
+        /// the app; a START intent's page is built again after the first download.
         /// </summary>
         public async Task RunUpdaters(bool forceUpdate = false, bool showPopups = true)
         {
@@ -181,6 +181,7 @@ namespace IxvoLor
                 return;
             }
 
+            var firstDownload = Merchant.LastUpdate == DateTime.MinValue;
             var updateAsked = DateTime.Now > UpdateDateTime && UpdateDateTime > Merchant.LastUpdate;
             if (!forceUpdate && !showPopups && Merchant.LastUpdate.Date == DateTime.Today && !updateAsked)
             {
@@ -228,6 +229,11 @@ namespace IxvoLor
             if (App.IntentAction == null)
             {
                 Application.Current.MainPage = new HomePage();
+            }
+            else if (firstDownload && App.IntentAction.ToUpper() == "START")
+            {
+                // The start page was built before there was a catalog.
+                ((App)Application.Current).ProcessStartIntent(App.IntentProductCommand);
             }
         }
 

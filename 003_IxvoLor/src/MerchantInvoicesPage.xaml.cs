@@ -86,18 +86,18 @@ namespace IxvoLor
 
         void OnStartDateSelected(object sender, EventArgs e)
         {
+            // selectedDate is set before the picker gets its date, because OnDateSelected uses it
+            // to decide which end of the range the picked date updates.
+            selectedDate = IntervalDates.Start;
             datePicker.Date = StartDate;
             FocusDatePicker();
-            // selectedDate is set after the picker gets its date, and OnDateSelected uses it to
-            // decide which end of the range the picked date updates.
-            selectedDate = IntervalDates.Start;
         }
 
         void OnEndDateSelected(object sender, EventArgs e)
         {
+            selectedDate = IntervalDates.End;
             datePicker.Date = EndDate;
             FocusDatePicker();
-            selectedDate = IntervalDates.End;
         }
 
         public void FocusDatePicker()

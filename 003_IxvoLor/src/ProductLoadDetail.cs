@@ -46,11 +46,13 @@ namespace IxvoLor
         public ICommand SelectFieldCommand { get; private set; }
         public ICommand SelectDenominationCommand { get; private set; }
 
-        /// <param name="phone">The account already known (the phone of a plans inquiry), else empty.</param>
-        public ProductLoadDetail(Product product, string phone = "")
+        /// <summary>
+        /// The account starts as the one already known: the phone of a plans inquiry, else empty.
+        /// </summary>
+        public ProductLoadDetail(Product product)
         {
             Product = product;
-            _phone = phone ?? string.Empty;
+            _phone = App.Initializer.PlansPhone ?? string.Empty;
             Denominations = (product.DenominationsList ?? string.Empty)
                 .Split(new[] { '|' }, StringSplitOptions.RemoveEmptyEntries)
                 .Select(d => decimal.Parse(d.Replace("$", "").Trim(), NumberStyles.Number, CultureInfo.InvariantCulture))
@@ -96,11 +98,12 @@ namespace IxvoLor
         }
 
         /// <summary>
-        /// The account as sent: the dial code and the number, or the mail account as typed.
+        /// The account as sent: the dial code and the number, or the mail account as typed; empty
+        /// with no number.
         /// </summary>
         public string FullPhone
         {
-            get { return CountryCodeVisible ? Product.DialCode + _phone : _phone; }
+            get { return CountryCodeVisible && _phone.Length > 0 ? Product.DialCode + _phone : _phone; }
         }
 
         public bool PinRequired

@@ -43,7 +43,7 @@ namespace IxvoLor
 
             // The same ProductLoadDetail is both the page's binding source and the app-wide
             // current product, which ContinueClicked reads back.
-            BindingContext = App.Initializer.CurrentProduct = new ProductLoadDetail(product, App.Initializer.PlansPhone);
+            BindingContext = App.Initializer.CurrentProduct = new ProductLoadDetail(product);
             // Returning false blocks the field and shows an alert; any other field name passes.
             App.Initializer.CurrentProduct.IsFieldValidHandler = (details, fieldName) =>
             {

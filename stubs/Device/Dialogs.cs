@@ -55,7 +55,8 @@ namespace DeviceHost
         }
 
         /// <summary>
-        /// Whether a loading dialog shows: the app is still at work.
+        /// Whether a loading dialog shows: the app is still at work, unless a dialog that waits for an
+        /// answer is on top of it.
         /// </summary>
         public bool Loading
         {
@@ -63,9 +64,14 @@ namespace DeviceHost
             {
                 lock (open)
                 {
-                    return busy.Count > 0 || open.OfType<Dialog>().Any(d => d.Kind == DialogKind.Loading);
+                    return (busy.Count > 0 || open.OfType<Dialog>().Any(d => d.Kind == DialogKind.Loading)) && !Answerable(open.LastOrDefault());
                 }
             }
+        }
+
+        static bool Answerable(object dialog)
+        {
+            return dialog != null && (!(dialog is Dialog acr) || acr.OkText != null || acr.CancelText != null);
         }
 
         public void Render(StringBuilder text)
@@ -159,7 +165,7 @@ namespace DeviceHost
             object dialog;
             lock (open)
             {
-                dialog = open.LastOrDefault(d => !(d is Dialog acr) || acr.OkText != null || acr.CancelText != null);
+                dialog = open.LastOrDefault(Answerable);
             }
             if (dialog == null)
             {

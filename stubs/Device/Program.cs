@@ -141,7 +141,7 @@ namespace DeviceHost
             string printed = null;
             while (!phone.Killed)
             {
-                Settle(phone, dialogs, ref shown);
+                Settle(phone, screen, dialogs, ref shown);
                 if (phone.Killed)
                 {
                     break;
@@ -166,7 +166,7 @@ namespace DeviceHost
                     }
                     else if (changed)
                     {
-                        Settle(phone, dialogs, ref shown);
+                        Settle(phone, screen, dialogs, ref shown);
                         printed = Print(screen, printed);
                         changed = false;
                     }
@@ -264,9 +264,10 @@ namespace DeviceHost
         /// <summary>
         /// Runs the main thread until the app is quiet: nothing queued for it, no worker busy, no request to
         /// the web services open and no loading dialog, for a moment. A page that came on screen meanwhile
-        /// is shown (it appears, the old one disappears), as the platform's renderers do.
+        /// is shown (it appears, the old one disappears), and its grids get their native views, as the
+        /// platform's renderers do.
         /// </summary>
-        static void Settle(Phone phone, Dialogs dialogs, ref Page shown)
+        static void Settle(Phone phone, Screen screen, Dialogs dialogs, ref Page shown)
         {
             var limit = DateTime.UtcNow + SettleLimit;
             var quiet = DateTime.UtcNow;
@@ -288,6 +289,10 @@ namespace DeviceHost
                         ((IPageController)current).SendAppearing();
                         current.Layout(new Rectangle(Point.Zero, Xamarin.Forms.Device.Info.ScaledScreenSize));
                     }
+                    quiet = DateTime.UtcNow;
+                }
+                else if (screen.Attach())
+                {
                     quiet = DateTime.UtcNow;
                 }
                 else if ((DateTime.UtcNow - quiet).TotalMilliseconds >= QuietMilliseconds)

@@ -16,7 +16,7 @@ namespace DeviceHost
     {
         readonly Dialogs dialogs;
         readonly List<Shown> shown = new List<Shown>();
-        readonly Dictionary<IxvoLor.CustomWebView, Android.Webkit.WebView> browsers = new Dictionary<IxvoLor.CustomWebView, Android.Webkit.WebView>();
+        readonly Dictionary<View, Android.Views.View> natives = new Dictionary<View, Android.Views.View>();
         readonly HashSet<DatePicker> hooked = new HashSet<DatePicker>();
         readonly HashSet<DatePicker> opened = new HashSet<DatePicker>();
         readonly HashSet<Picker> focusables = new HashSet<Picker>();
@@ -131,9 +131,13 @@ namespace DeviceHost
                     ShowList(list, text, depth);
                     return;
                 case XLabs.Forms.Controls.GridView grid:
-                    foreach (var item in grid.ItemsSource?.Cast<object>() ?? Enumerable.Empty<object>())
+                    // Each cell its renderer's native grid shows; a pick is the native grid's item click.
+                    var cells = (Android.Widget.GridView)Rendered(grid);
+                    for (var i = 0; i < cells.ChildCount; i++)
                     {
-                        Add(text, depth, "item", Tile(item), () => grid.InvokeItemSelectedEvent(grid, item));
+                        var cell = cells.GetChildAt(i);
+                        var position = i;
+                        Add(text, depth, "item", string.Join(" | ", NativeTexts(cell)), () => cells.PerformItemClick(cell, position, cells.Adapter.GetItemId(position)));
                     }
                     return;
                 case Label label when summarized && Tapper(label) == null:
@@ -191,7 +195,7 @@ namespace DeviceHost
                     return;
                 case IxvoLor.CustomWebView custom:
                     // Each link of the page its renderer's web view shows, to touch.
-                    var browser = Rendered(custom);
+                    var browser = (Android.Webkit.WebView)Rendered(custom);
                     foreach (var link in browser.Links)
                     {
                         var address = link.Value;
@@ -289,20 +293,76 @@ namespace DeviceHost
         }
 
         /// <summary>
-        /// The native web view of the renderer the app exports for its web view, made once when the view is
-        /// first on screen (the renderer then loads the page), as the platform does.
+        /// The native view of the renderer the app exports for a view (its web view, its grid), made once when
+        /// the view is first on screen (the renderer then loads the page or lays out the cells), as the
+        /// platform does.
         /// </summary>
-        Android.Webkit.WebView Rendered(IxvoLor.CustomWebView view)
+        Android.Views.View Rendered(View view)
         {
-            if (!browsers.TryGetValue(view, out var browser))
+            if (!natives.TryGetValue(view, out var native))
             {
-                var exported = view.GetType().Assembly.GetCustomAttributesData()
+                var exported = typeof(IxvoLor.App).Assembly.GetCustomAttributesData()
                     .First(a => a.AttributeType == typeof(ExportRendererAttribute) && (System.Type)a.ConstructorArguments[0].Value == view.GetType());
                 var renderer = Activator.CreateInstance((System.Type)exported.ConstructorArguments[1].Value);
                 renderer.GetType().GetMethod("SetElement").Invoke(renderer, new object[] { view });
-                browser = browsers[view] = (Android.Webkit.WebView)renderer.GetType().GetProperty("Control").GetValue(renderer);
+                native = natives[view] = (Android.Views.View)renderer.GetType().GetProperty("Control").GetValue(renderer);
             }
-            return browser;
+            return native;
+        }
+
+        /// <summary>
+        /// Makes the native views of the grids on screen that have none yet, as the platform makes the renderer
+        /// of a view that comes on screen; true when it made one (its layout then runs on the main thread).
+        /// </summary>
+        public bool Attach()
+        {
+            var made = false;
+            foreach (var grid in Grids(Current()))
+            {
+                made |= !natives.ContainsKey(grid);
+                Rendered(grid);
+            }
+            return made;
+        }
+
+        static IEnumerable<XLabs.Forms.Controls.GridView> Grids(Element element)
+        {
+            if (element is XLabs.Forms.Controls.GridView grid)
+            {
+                yield return grid;
+            }
+            foreach (var inner in element?.LogicalChildren.ToList() ?? new List<Element>())
+            {
+                foreach (var found in Grids(inner))
+                {
+                    yield return found;
+                }
+            }
+        }
+
+        /// <summary>
+        /// What a person sees in a native view: the text of each visible text view, the file of each image.
+        /// </summary>
+        static IEnumerable<string> NativeTexts(Android.Views.View view)
+        {
+            switch (view)
+            {
+                case Android.Widget.TextView label when label.Visibility == Android.Views.ViewStates.Visible && !string.IsNullOrWhiteSpace(label.Text):
+                    yield return label.Text.Trim();
+                    break;
+                case Android.Widget.ImageView image when image.Bitmap?.Source != null:
+                    yield return Path.GetFileName(image.Bitmap.Source);
+                    break;
+                case Android.Views.ViewGroup group:
+                    for (var i = 0; i < group.ChildCount; i++)
+                    {
+                        foreach (var inner in NativeTexts(group.GetChildAt(i)))
+                        {
+                            yield return inner;
+                        }
+                    }
+                    break;
+            }
         }
 
         static string CellText(Cell cell)
@@ -414,15 +474,6 @@ namespace DeviceHost
                 }
             }
             return type.Name;
-        }
-
-        /// <summary>
-        /// A tile of a grid view: its item's name and the image the grid's renderer draws for it.
-        /// </summary>
-        static string Tile(object item)
-        {
-            var image = item.GetType().GetMethod("GetImagePath", System.Type.EmptyTypes)?.Invoke(item, null) as string;
-            return Describe(item) + (string.IsNullOrEmpty(image) ? "" : " (" + Path.GetFileName(image) + ")");
         }
 
         void Add(StringBuilder text, int depth, string kind, string label, Action tap, View field = null)

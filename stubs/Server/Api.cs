@@ -133,7 +133,7 @@ namespace Server
             }).ToList());
         }
 
-        /// <summary>Top sellers: the seed's order, with what the merchant has released most moved first.</summary>
+        /// <summary>Top sellers: the seed's order, with what the merchant has released most moved first; a better seller has a higher Index.</summary>
         static IResult SalesIndex(Store store, string merchantId)
         {
             var merchant = store.Merchant(merchantId);
@@ -142,7 +142,7 @@ namespace Server
                 .GroupBy(o => o.ProductCode).ToDictionary(g => g.Key, g => g.Count());
             var codes = store.Seed.SalesIndex.Concat(sold.Keys.Where(c => !store.Seed.SalesIndex.Contains(c))).ToList();
             return Ok(codes.OrderByDescending(c => sold.GetValueOrDefault(c)).ThenBy(codes.IndexOf)
-                .Select((c, i) => new { Index = i + 1, ProductName = store.Product(c).Name, ProductCode = c }).ToList());
+                .Select((c, i) => new { Index = codes.Count - i, ProductName = store.Product(c).Name, ProductCode = c }).ToList());
         }
 
         /// <summary>
@@ -356,7 +356,7 @@ namespace Server
             var product = store.Product(order.ProductCode);
             if (order.Kind == "sim")
             {
-                var phone = Bool(request, "PortInAfterActivate") ? Str(request, "PhoneToPort") : "305" + (order.OrderNumber % 10000000).ToString("D7");
+                var phone = Bool(request, "PortInAfterActivate") ? Str(request, "PhoneToPort") : (Str(request, "AreaCode") ?? "305") + (order.OrderNumber % 10000000).ToString("D7");
                 lines.Add("SIM: " + (Str(request, "SimNumber") ?? Str(request, "EZCodeNumber")));
                 lines.Add("PHONE NUMBER: " + phone);
             }

@@ -130,6 +130,16 @@ Public Class PageTests
     End Sub
 
     <Fact>
+    Public Sub CreditCardTotalsLinkABankToItsPayments()
+        Dim b = OpenPage("CreditCard.aspx")
+        b.Post("BankView", "RadioButton2", "__EVENTTARGET", "RadioButton2")
+        Assert.Contains("VISA|กสิกรไทย|3,500.00|", GridText(b.Post("DropDownList3", "VISA", "DropDownList2", "All", "btnGo", "แสดงรายงาน")))
+        b.Get(WebUtility.HtmlDecode(Regex.Match(b.Html, "<a href=""([^""]*)"">กสิกรไทย</a>").Groups(1).Value))
+        Assert.Contains("<span id=""lblBankName"">ธนาคาร กสิกรไทย</span>", b.Html)
+        Assert.EndsWith("รวม||||3500|", GridText(b.Html))
+    End Sub
+
+    <Fact>
     Public Sub VendorsReportSumsReceivedDocumentsOfTheChosenGroup()
         Dim b = OpenPage("vendors.aspx")
         Assert.Contains("<option value=""ผู้ผลิต"">", b.Html)
@@ -138,6 +148,13 @@ Public Class PageTests
         Assert.Equal("วันที่|ผู้จำหน่าย|เลขที่เอกสาร|จำนวนเงิน|" & vbLf & "05 Mar 2024|บริษัท สยามเทรด จำกัด|RR6703/00015PO6703/00007|565.00|" & vbLf &
             "||ยอดรวม|$565.00|", rows)
         Assert.Contains("RR6703/00015<br>PO6703/00007", b.Html)
+    End Sub
+
+    <Fact>
+    Public Sub VendorWithNoDocumentsShowsAnEmptyReport()
+        Dim b = OpenPage("vendors.aspx")
+        Assert.Equal("วันที่|ผู้จำหน่าย|เลขที่เอกสาร|จำนวนเงิน|" & vbLf & "||ยอดรวม|$0.00|",
+            GridText(b.Post("DropDownList2", "ร้านสมบูรณ์", "btnOK", "ตกลง")))
     End Sub
 
     <Fact>

@@ -3,6 +3,7 @@ using IxvoLor.Droid;
 using Xamarin.Forms;
 using System.Collections.Generic;
 
+[assembly: Dependency(typeof(SiiPrinter))]
 namespace IxvoLor.Droid
 {
     public class SiiPrinter : IRealPrinter

@@ -45,7 +45,8 @@
     <asp:DataGrid id="DataGrid2" runat="server" AutoGenerateColumns="False" HeaderStyle-ForeColor="White">
       <Columns>
         <asp:BoundColumn DataField="CreditCardType" HeaderText="ชนิดบัตร" />
-        <asp:BoundColumn DataField="bankname" HeaderText="ธนาคาร" />
+        <asp:TemplateColumn HeaderText="ธนาคาร"><ItemTemplate><asp:HyperLink runat="server" Text='<%# Eval("bankname") %>' Visible='<%# Eval("bankname").ToString().Trim() != "" %>'
+            NavigateUrl='<%# "BankDetail.aspx?CreditCardType=" + Server.UrlEncode(Eval("CreditCardType").ToString()) + "&BankName=" + Server.UrlEncode(Eval("bankname").ToString()) %>' /></ItemTemplate></asp:TemplateColumn>
         <asp:BoundColumn DataField="Amount" HeaderText="จำนวนเงิน" ItemStyle-HorizontalAlign="Right" />
       </Columns>
     </asp:DataGrid>

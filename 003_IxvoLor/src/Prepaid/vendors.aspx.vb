@@ -173,10 +173,10 @@ Public Class Vendors
         Dim sum As Double
         Try
             dt = ListDataMember(pStrSQL, oConn)
+            ' RecieptNo does not come from the query. It is added here so each row and the
+            ' total row can hold the combined receipt text.
+            dt.Columns.Add(New DataColumn("RecieptNo", Type.GetType("System.String")))
             If dt.Rows.Count <> 0 Then
-                ' RecieptNo does not come from the query. It is added here so each row and the
-                ' total row can hold the combined receipt text.
-                dt.Columns.Add(New DataColumn("RecieptNo", Type.GetType("System.String")))
                 ' Only the first row's YearSetting is read, and it decides the year for every row.
                 ' When it is 1, 543 is added to each purchase document's year. Otherwise that year
                 ' is shown as stored.

@@ -7,14 +7,18 @@ namespace Android.Graphics
 	[Register ("android/graphics/Bitmap", DoNotGenerateAcw = true)]
 	public sealed partial class Bitmap : Java.Lang.Object
 	{
-		internal Bitmap (int width, int height)
+		internal Bitmap (int width, int height, string source = null)
 		{
 			Width = width;
 			Height = height;
+			Source = source;
 		}
 
 		public int Width { get; }
 
 		public int Height { get; }
+
+		/// <summary>The file it was decoded from (what a screen shows of it); null for another.</summary>
+		public string Source { get; }
 	}
 }

@@ -71,7 +71,7 @@ namespace Android.Graphics
 				if (opts.InJustDecodeBounds)
 					return null;
 			}
-			return new Bitmap (size.Value.Width / sample, size.Value.Height / sample);
+			return new Bitmap (size.Value.Width / sample, size.Value.Height / sample, pathName);
 		}
 
 		[Register ("android/graphics/BitmapFactory$Options", DoNotGenerateAcw = true)]

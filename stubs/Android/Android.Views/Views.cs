@@ -91,6 +91,8 @@ namespace Android.Views
 
 		public void AddView (View child) => Children.Add (child);
 
+		public int ChildCount => Children.Count;
+
 		/// <summary>Null when there is no child at the index, as on Android.</summary>
 		public View GetChildAt (int index) => index >= 0 && index < Children.Count ? Children [index] : null;
 

@@ -1,6 +1,7 @@
 // Stand-in for Mono.Android's Android.Widget views the app builds: GridView (its cells come from its adapter),
 // ImageView, LinearLayout, TextView, AbsoluteLayout, and BaseAdapter.
 using System;
+using Android.App;
 using Android.Content;
 using Android.Graphics;
 using Android.Runtime;
@@ -54,8 +55,13 @@ namespace Android.Widget
 
 		public virtual IListAdapter Adapter { get; set; }
 
-		/// <summary>Asks the adapter again for the view of each of its items, recycling the views it gave before.</summary>
-		public void InvalidateViews ()
+		/// <summary>
+		/// Asks the adapter again for the view of each of its items, recycling the views it gave before, in the
+		/// next layout pass on the main thread.
+		/// </summary>
+		public void InvalidateViews () => AndroidHost.Current.Post (LayoutChildren);
+
+		void LayoutChildren ()
 		{
 			if (Adapter == null)
 				return;

@@ -1,7 +1,7 @@
 // Stands for the app's customised copy of the XLabs GridView: the members the pages and the Android
 // renderer (src/XLabs/Forms/Controls/GridViewRenderer.cs) use. It holds the items (ItemsSource)
-// and the layout the renderer draws them with, and raises ItemSelected for the item a renderer or
-// the device program passes to InvokeItemSelectedEvent.
+// and the layout the renderer draws them with, and raises ItemSelected for the item a renderer
+// passes to InvokeItemSelectedEvent.
 using System;
 using System.Collections;
 using Xamarin.Forms;

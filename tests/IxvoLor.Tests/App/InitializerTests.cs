@@ -19,12 +19,12 @@ namespace IxvoLor.Tests.App
         static Initializer Initializer => IxvoLor.App.Initializer;
 
         /// <summary>
-        /// As the APPUPDATE intent runs it: started by an intent, so it ends without showing the
-        /// home page.
+        /// As the app's start runs it for a caller's RELEASE intent: started by an intent, so it
+        /// ends without showing the home page.
         /// </summary>
         static async Task RunUpdatersFromAnIntent(bool forceUpdate, bool showPopups)
         {
-            IxvoLor.App.IntentAction = "START";
+            IxvoLor.App.IntentAction = "RELEASE";
             try
             {
                 await Initializer.RunUpdaters(forceUpdate, showPopups);

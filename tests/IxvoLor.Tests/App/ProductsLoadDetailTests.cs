@@ -7,6 +7,7 @@ namespace IxvoLor.Tests.App
     /// What the purchase page's keyboards and amount buttons enter into the product being sold,
     /// and when it is complete enough to place the order.
     /// </summary>
+    [Collection(AppHostCollection.Name)]
     public class ProductsLoadDetailTests
     {
         static ProductLoadDetail Detail(string extraDetails = null, string dialCode = null, bool askPhone = true) =>
@@ -24,6 +25,7 @@ namespace IxvoLor.Tests.App
         public void AnInternationalTopUpIsEnteredAndReadyToOrder()
         {
             var detail = Detail(dialCode: "52");
+            Assert.Equal("", detail.FullPhone);
             Type(detail, "5512345678");
             detail.SelectDenominationCommand.Execute(20m);
 

@@ -1,5 +1,5 @@
 // The app started through the device stand-in (stubs/Device), as a person starts it from the README: from the
-// launcher on a new device, and by a caller app's START intent. Each run is the device program with its own
+// launcher on a new device, and by a caller app's START intent; the product grids it draws. Each run is the device program with its own
 // server stand-in, its screen read from standard output.
 using System;
 using System.Diagnostics;
@@ -75,19 +75,29 @@ namespace IxvoLor.Tests.DeviceHost
         {
             var home = device.Screen.LastIndexOf("== HomePage ==", StringComparison.Ordinal);
             Assert.True(home >= 0, device.Screen);
-            // The top sellers of the server's sales index, with their downloaded images.
-            Assert.Contains("[image, tap] 301001.png", device.Screen.Substring(home));
-            Assert.Contains("[image, tap] 302001.png", device.Screen.Substring(home));
+            // The top sellers of the server's sales index, best first, with their downloaded images.
+            var strip = device.Screen.Substring(home);
+            Assert.InRange(strip.IndexOf("[image, tap] 301001.png", StringComparison.Ordinal), 0, strip.IndexOf("[image, tap] 302001.png", StringComparison.Ordinal) - 1);
         }
 
         [Fact]
         public void StartIntentForDomesticReachesTheProductList()
         {
-            var screen = device.Run("--action com.ellafen.prepaidmini --extra COMMAND=START --extra PRODUCT=DOMESTIC", "quit");
+            // On a new device: the page is built again once the catalog is downloaded.
+            var screen = device.Run("--reset --action com.ellafen.prepaidmini --extra COMMAND=START --extra PRODUCT=DOMESTIC", "quit");
 
             Assert.Contains("== ProductSelectPage", screen);
             Assert.Contains("Domestic Top-Up", screen);
-            Assert.Contains("[item] ATT PREPAID REFILL (301001.png)", screen);
+            // The grid's renderer draws each product's image; its code only when the settings ask for it.
+            Assert.Contains("[item] 301001.png\n", screen);
+        }
+
+        [Fact]
+        public void TheProductCodesSettingShowsTheCodesOnTheProductImages()
+        {
+            var screen = device.Run("", "tap 6\ntype 2 7410\ntap 5\ntap 7\ntap 5\nback\nback\ntap 7\nquit");
+
+            Assert.Contains("[item] 301001.png | 301001\n", screen);
         }
     }
 }

@@ -47,7 +47,6 @@ namespace IxvoLor.Tests.Droid
             Assert.Equal(typeof(Documents_Android), Serving(typeof(IDocuments)));
             Assert.Equal(typeof(DeviceIdentifier_Android), Serving(typeof(IDeviceIdentifier)));
             Assert.Equal(typeof(SQLite_Android), Serving(typeof(ISQLite)));
-            Assert.Equal(typeof(OtherPrinter), Serving(typeof(IRealPrinter)));
             // 40 pixels in sp of the register's screen (scaled density 1.5).
             Assert.Equal(26, new FontSize_Android().GetExtraLargeSize());
         }

@@ -46,6 +46,11 @@ namespace IxvoLor.Tests.Jobs
             start.GestureRecognizers.OfType<TapGestureRecognizer>().Single().SendTapped(start);
             invoices.FindByName<DatePicker>("datePicker").Date = DateTime.Today.AddDays(-21);
             PageHost.Shows(invoices, "# 50121");
+            // Picking the end keeps the start.
+            var end = invoices.FindByName<Label>("endDate");
+            end.GestureRecognizers.OfType<TapGestureRecognizer>().Single().SendTapped(end);
+            invoices.FindByName<DatePicker>("datePicker").Date = DateTime.Today.AddDays(-14);
+            Assert.Equal((DateTime.Today.AddDays(-21), DateTime.Today.AddDays(-14)), (invoices.StartDate, invoices.EndDate));
         });
 
         /// <summary>
@@ -157,22 +162,25 @@ namespace IxvoLor.Tests.Jobs
             return File.Exists(paper) ? File.ReadAllLines(paper) : new string[0];
         }
 
-        const string Sale = "tap 7\npick 3\ntype 3 3055551234\ntap 6\ntap 11\ntap 8\n";
+        // From the home page's Wireless Top-Up tile, line 8 on a register terminal (its shopping cart above), else 7.
+        static string Sale(int tile) => "tap " + tile + "\npick 3\ntype 3 3055551234\ntap 6\ntap 11\ntap 8\n";
 
         [Fact]
         public void PendingOrdersAreRemovedOrPaidAndReleasedOnTheRegister()
         {
             // Two sales left unpaid at the register; the first is removed, the other paid and released.
             var screen = device.Run("--register terminal",
-                Sale + "answer cancel\ntap 3\n" + Sale + "answer cancel\ntap 3\ntap 4\ntap 5\npick 4\ntap 9\ntap 12\nanswer ok\npaper register\nquit");
+                Sale(8) + "answer cancel\ntap 3\n" + Sale(8) + "answer cancel\ntap 3\ntap 5\ntap 5\npick 4\ntap 9\ntap 12\nanswer ok\npaper register\nquit");
+            Assert.Contains("  2. Shopping Cart", screen);
             var pending = screen.Substring(screen.LastIndexOf("> tap 5", StringComparison.Ordinal));
             Assert.Single(pending.Substring(0, pending.IndexOf("> pick 4", StringComparison.Ordinal)).Split('\n'), l => l.Contains("[item] ATT PREPAID REFILL"));
             Assert.Contains("Your order has been successfully completed.", screen);
             Assert.Single(Receipts(), l => l.StartsWith("ORDER: "));
 
             // J18: on a till, the register's payment of its order releases the prepaid item.
-            screen = device.Run("--reset --register till", Sale + "answer ok\nshow\nquit");
+            screen = device.Run("--reset --register till", Sale(7) + "answer ok\nshow\nquit");
             Assert.True(Receipts().Count(l => l.StartsWith("ORDER: ")) == 1, screen);
+            Assert.DoesNotContain("Shopping Cart", screen);
         }
     }
 }

@@ -130,7 +130,7 @@ namespace IxvoLor.Tests.Jobs
             Assert.Contains("$49.49", bill);
             Assert.Contains("\"To\":\"13055551234\"", File.ReadAllText(outbox));
 
-            var sim = device.Run("--register terminal", "tap 7\ntap 2\npick 4\ntype 7 123456789\ntap 13\ntype 7 123456789\ntap 13\n"
+            var sim = device.Run("--register terminal", "tap 8\ntap 2\npick 4\ntype 7 123456789\ntap 13\ntype 7 123456789\ntap 13\n"
                 + "type 7 JOE\ntap 43\ntype 7 @\ntap 43\ntype 7 MAIL\ntap 43\ntype 7 .\ntap 43\ntype 7 COM\ntap 13\ntype 7 3055551234\ntap 13\ntype 7 33101\ntap 13\n"
                 + "answer ok\ntap 46\ntype 7 ANA\ntap 16\ntype 7 DIAZ\ntap 16\ntype 7 3055559876\ntap 16\npick 14 1\ntap 16\ntype 7 ACCT\ntap 16\ntype 7 PASS\ntap 16\ntype 7 PASS\ntap 16\n"
                 + "tap 21\ntap 8\nanswer ok\ntap 3\ntap 35\ntype 2 JOE\ntap 36\ntype 2 @\ntap 36\ntype 2 MAIL\ntap 36\ntype 2 .\ntap 36\ntype 2 COM\ntap 5\nquit");

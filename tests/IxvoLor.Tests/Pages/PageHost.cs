@@ -49,7 +49,7 @@ namespace IxvoLor.Tests.Pages
                     CultureInfo.CurrentCulture = new CultureInfo("en-US");
                     if (!_updated)
                     {
-                        App.IntentAction = "START";
+                        App.IntentAction = "RELEASE";
                         var update = App.Initializer.RunUpdaters(true, false);
                         RunUntil(() => update.IsCompleted);
                         App.IntentAction = null;

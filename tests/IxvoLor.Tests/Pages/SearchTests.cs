@@ -66,7 +66,7 @@ namespace IxvoLor.Tests.Pages
 
             Search(page.AddCharCommand, "S", "U");
             Assert.Equal("Tolls", page.ProductsGrouped.Single().Key);
-            Assert.Equal(new[] { "SUNPASS DOCUMENT PAYMENT", "SUNPASS REPLENISHMENT" }, Names("Tolls"));
+            Assert.Equal(new[] { "SUNPASS" }, Names("Tolls"));
             Search(page.AddCharCommand, "X");
             Assert.Empty(page.ProductsGrouped);
             Assert.Equal("No Products Found", page.FindByName<Label>("labelLoading").Text);
@@ -78,6 +78,7 @@ namespace IxvoLor.Tests.Pages
             Assert.IsType<BPAccountPage>(Tap(list, all.Single(p => p.Name == "FLORIDA POWER AND LIGHT"), page.OnItemSelected));
             Assert.IsType<ProductSelectPage>(Tap(list, all.Single(p => p.Name == "TELCEL"), page.OnItemSelected));
             Assert.IsType<PurchaseDetailsPage>(Tap(list, all.Single(p => p.Name == "ATT PREPAID REFILL"), page.OnItemSelected));
+            Assert.IsType<ReplenishPage>(Tap(list, all.Single(p => p.Name == "SUNPASS"), page.OnItemSelected));
         });
 
         [Fact]

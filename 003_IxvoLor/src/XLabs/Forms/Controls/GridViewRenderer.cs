@@ -14,6 +14,7 @@ using IxvoLor;
 using Xamarin.Forms.Platform.Android;
 using System.IO;
 
+[assembly: Xamarin.Forms.ExportRenderer(typeof(XLabs.Forms.Controls.GridView), typeof(XLabs.Forms.Controls.GridViewRenderer))]
 namespace XLabs.Forms.Controls
 {
     public class GridViewRenderer : Xamarin.Forms.Platform.Android.ViewRenderer<GridView, Android.Widget.GridView>
