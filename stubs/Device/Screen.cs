@@ -317,27 +317,12 @@ namespace DeviceHost
         public bool Attach()
         {
             var made = false;
-            foreach (var grid in Grids(Current()))
+            foreach (var grid in Current()?.Descendants().OfType<XLabs.Forms.Controls.GridView>().ToList() ?? new List<XLabs.Forms.Controls.GridView>())
             {
                 made |= !natives.ContainsKey(grid);
                 Rendered(grid);
             }
             return made;
-        }
-
-        static IEnumerable<XLabs.Forms.Controls.GridView> Grids(Element element)
-        {
-            if (element is XLabs.Forms.Controls.GridView grid)
-            {
-                yield return grid;
-            }
-            foreach (var inner in element?.LogicalChildren.ToList() ?? new List<Element>())
-            {
-                foreach (var found in Grids(inner))
-                {
-                    yield return found;
-                }
-            }
         }
 
         /// <summary>

@@ -76,8 +76,7 @@ namespace IxvoLor.Tests.DeviceHost
             var home = device.Screen.LastIndexOf("== HomePage ==", StringComparison.Ordinal);
             Assert.True(home >= 0, device.Screen);
             // The top sellers of the server's sales index, best first, with their downloaded images.
-            var strip = device.Screen.Substring(home);
-            Assert.InRange(strip.IndexOf("[image, tap] 301001.png", StringComparison.Ordinal), 0, strip.IndexOf("[image, tap] 302001.png", StringComparison.Ordinal) - 1);
+            Assert.Matches(@"\[image, tap\] 301001\.png\n.*\[image, tap\] 302001\.png", device.Screen.Substring(home));
         }
 
         [Fact]
