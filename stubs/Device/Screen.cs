@@ -179,7 +179,7 @@ namespace DeviceHost
                     return;
                 case Picker picker:
                     var options = picker.Items.Select((item, i) => (i + 1) + " " + item);
-                    Add(text, depth, "picker", Field(picker.Title, picker.SelectedItem?.ToString() ?? (picker.SelectedIndex >= 0 ? picker.Items[picker.SelectedIndex] : null)) + " {" + string.Join(", ", options) + "}", null, picker);
+                    Add(text, depth, "picker", Field(picker.Title, picker.SelectedIndex >= 0 ? picker.Items[picker.SelectedIndex] : null) + " {" + string.Join(", ", options) + "}", null, picker);
                     return;
                 case DatePicker date:
                     Add(text, depth, "date", date.Date.ToString(date.Format ?? "d"), null, date);
