@@ -69,6 +69,12 @@ Public Class CardDetail2
         myBindData()
     End Sub
 
+    Private Sub Page_Unload(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Unload
+        If Not oConn Is Nothing Then
+            oConn.Close()
+        End If
+    End Sub
+
     Public Sub myBindData()
 
         Dim iRec As Integer
@@ -110,9 +116,9 @@ Public Class CardDetail2
                 mStrSQL = "Select DISTINCT CardNo,CurrentAmountMoney,amount,HistoryDateTime,Transactionid, '' as ExpireDate,Computerid, " & _
                     " ph.Staffid, ''as  MemberAddress1 ,'' as   MemberAddress2 ,'' as MemberCity,'' as provincename,'' as memberzipcode," & _
                 " '' as memberTelephone, '' as memberMobile, " & _
-                    " '' as StaffName,'Non Member' as mName  From PrepaidCardInfo pf, Members m, PrepaidCardHistory ph, " & _
-                    "Staffs st, Provinces pr Where(pf.Deleted = 0 And pf.PayTypeID = 9 And " & _
-                    "pf.MemberID <> 0) and pr.LangID = 2 and pf.CardID = " & pCardID & _
+                    " '' as StaffName,'Non Member' as mName  From PrepaidCardInfo pf, PrepaidCardHistory ph, " & _
+                    "Staffs st Where(pf.Deleted = 0 And pf.PayTypeID = 9 And " & _
+                    "pf.MemberID <= 0) and pf.CardID = " & pCardID & _
                     " and pf.CardID = ph.CardID  and pf.PayTypeID = ph.PayTypeID " & _
                     " and ph.Staffid = st.Staffid"
 
