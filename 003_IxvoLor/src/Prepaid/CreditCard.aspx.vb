@@ -234,9 +234,9 @@ Public Class CreditCard
 
             ' "xxx" is the marker ChkData returns when neither a card type nor a bank nor a date
             ' is chosen; it stops the bind.
-            If myStr1 = "xxx" Then Exit Sub
+            If myStr1 Is Nothing OrElse myStr1 = "xxx" Then Exit Sub
 
-            Dim myStr As String = ChkData1()
+            Dim myStr As String = myStr1
             myBindData(myStr, DataGrid2)
         Else
             Panel5.Visible = True
@@ -244,9 +244,9 @@ Public Class CreditCard
 
             Dim myStr1 As String = ChkData()
 
-            If myStr1 = "xxx" Then Exit Sub
+            If myStr1 Is Nothing OrElse myStr1 = "xxx" Then Exit Sub
 
-            Dim myStr As String = ChkData()
+            Dim myStr As String = myStr1
             myBindData(myStr, DataGrid1)
         End If
 
