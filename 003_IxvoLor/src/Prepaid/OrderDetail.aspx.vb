@@ -58,6 +58,10 @@ Public Class OrderDetail11
         myBindData()
     End Sub
 
+    Private Sub Page_Unload(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Unload
+        If Not oConn Is Nothing Then oConn.Dispose()
+    End Sub
+
     Public Sub myBindData()
 
         Dim mStrSQL As String
@@ -74,12 +78,12 @@ Public Class OrderDetail11
         Label1.Text = "Receipt No: " & objClass.GentCode(pTrans, pwdid, oConn)
         ' The first SELECT lists item lines with their discount detail. The second adds the
         ' bill-level other discount, negated so it reduces the total, with amount '0' so it adds
-        ' nothing to the quantity. UNION removes identical rows, so the discount appears once even
+        ' nothing to the quantity. DISTINCT in the second SELECT keeps the discount to one row even
         ' though every qualifying order line produces it.
-        mStrSQL = "select DISTINCT pd.productname, FORMAT(od.amount,0) as amount, FORMAT(odis.SalePrice,2)as  SalePrice, DATE_FORMAT(ph.HistoryDateTime,'%d %b %Y')as HistoryDateTime" & _
+        mStrSQL = "select DISTINCT od.OrderDetailID, pd.productname, FORMAT(od.amount,0) as amount, FORMAT(odis.SalePrice,2)as  SalePrice, DATE_FORMAT(ph.HistoryDateTime,'%d %b %Y')as HistoryDateTime" & _
     " from orderdetail od, prepaidcardhistory ph,products pd,orderdiscountdetail odis where od.transactionid = " & pTrans & " And od.computerid = " & pwdid & " and od.transactionid = ph.transactionid And  od.computerid = ph.computerid " & _
     " and od.productid = pd.productid and   od.transactionid = odis.transactionid and od.computerid = odis.computerid and od.OrderDetailID = odis.OrderDetailID " & _
-    "Union select 'ส่วนลด ' as productname,'0' as amount ,FORMAT(-ot.otheramountdiscount,2) as otheramountdiscount,' ' as HistoryDateTime" & _
+    "Union ALL select DISTINCT 0 as OrderDetailID, 'ส่วนลด ' as productname,'0' as amount ,FORMAT(-ot.otheramountdiscount,2) as otheramountdiscount,' ' as HistoryDateTime" & _
         " from orderdetail od, ordertransaction ot where od.transactionid = " & pTrans & " And od.computerid = " & pwdid & " and od.transactionid = ot.transactionid and od.computerid = ot.computerid  and od.productsettype <> -1"
 
         Try
@@ -87,6 +91,8 @@ Public Class OrderDetail11
             ' An empty result makes Rows(0) throw, and the catch shows the message as an alert.
             Label2.Text = "Date " & oData.Rows(0)("HistoryDateTime")
             DataGrid1.DataSource = oData
+            mTotal = 0
+            runningSum = 0
             DataGrid1.DataBind()
 
         Catch Ex As Exception
