@@ -38,12 +38,15 @@ Public Class PageTests
     End Sub
 
     <Fact>
-    Public Sub CardSearchFindsMemberCardsByNamePrefix()
+    Public Sub CardSearchFindsMemberCardsByNamePrefixOrCardNumber()
         Dim b = OpenPage("Prepaid.aspx")
         Dim rows = GridText(b.Post("ShowMode", "RadioButton2", "txtByName", "สม", "btnSubmit1", "ค้นหา"))
         Assert.Contains("9000000001|สมศรี มีสุข|M001|", rows)
         Assert.Contains("ยอดรวม||||||$450.00|", rows)
         Assert.DoesNotContain("9000000002", rows)
+        rows = GridText(OpenPage("Prepaid.aspx").Post("ShowMode", "RadioButton2", "txtByCardNo", "9000000002", "btnSubmit1", "ค้นหา"))
+        Assert.Contains("ยอดรวม||||||$1,250.50|", rows)
+        Assert.DoesNotContain("9000000001", rows)
     End Sub
 
     <Fact>

@@ -56,6 +56,10 @@ Public Class Prepaid
         End If
     End Sub
 
+    Private Sub Page_Unload(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Unload
+        If Not oConn Is Nothing Then oConn.Close()
+    End Sub
+
     Private Sub btnShow_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnShow.Click
         If RadioButton1.Checked = True Then
             DisableTextBox()
@@ -163,6 +167,12 @@ Public Class Prepaid
         If txtByMemberCode.Text <> "" Then
 
             Where = " And m.MemberCode Like '" & EscapeSql(txtByMemberCode.Text) & "%'"
+            mString &= Where
+
+        End If
+        If txtByCardNo.Text <> "" Then
+
+            Where = " And pf.CardNo Like '" & EscapeSql(txtByCardNo.Text) & "%'"
             mString &= Where
 
         End If
