@@ -231,8 +231,8 @@ Public Class Vendor
             dt = ClassWeb.ListDataMember(pStrSQL, oConn)
             Dim total As Double
             Dim Strxxx As String
+            dt.Columns.Add(New DataColumn("RecieptNo", System.Type.GetType("System.String")))
             If dt.Rows.Count <> 0 Then
-                dt.Columns.Add(New DataColumn("RecieptNo", System.Type.GetType("System.String")))
                 ' YearSetting is read from the first row only, and that one value decides the year
                 ' format for every row in the table.
                 If dt.Rows(0).Item("YearSetting") = 1 Then
@@ -254,9 +254,9 @@ Public Class Vendor
                         Strxxx = "Select dt.DocumentTypeHeader,doc.DocumentMonth, doc.DocumentYear, doc.DocumentNumber, DATE_FORMAT(doc.DocumentDate,'%d %b %Y')as DocumentDate From Document doc,DocumentType dt Where(doc.DocumentTypeID = 1 And doc.DocumentID = " & _
                             dt.Rows(i).Item("DocumentIDRef") & " and dt.LangID = 1) and doc.DocumentTypeID = dt.DocumentTypeID"
                         dt1 = ClassWeb.ListDataMember(Strxxx, oConn)
-                        ' Only this row's own year stays unshifted. The linked document's year is
-                        ' still shifted by 543, the same as in the other branch.
-                        dt.Rows(i).Item("RecieptNo") = ClassWeb.GetReceiptHeader(dt.Rows(i).Item("DocumentTypeHeader"), (dt.Rows(i).Item("DocumentYear")), dt.Rows(i).Item("DocumentMonth"), dt.Rows(i).Item("DocumentNumber")) & "<br>" & ClassWeb.GetReceiptHeader(dt1.Rows(0).Item("DocumentTypeHeader"), (dt1.Rows(0).Item("DocumentYear") + 543), dt1.Rows(0).Item("DocumentMonth"), dt1.Rows(0).Item("DocumentNumber"))
+                        ' Neither this row's own year nor the linked document's year is shifted
+                        ' here.
+                        dt.Rows(i).Item("RecieptNo") = ClassWeb.GetReceiptHeader(dt.Rows(i).Item("DocumentTypeHeader"), (dt.Rows(i).Item("DocumentYear")), dt.Rows(i).Item("DocumentMonth"), dt.Rows(i).Item("DocumentNumber")) & "<br>" & ClassWeb.GetReceiptHeader(dt1.Rows(0).Item("DocumentTypeHeader"), (dt1.Rows(0).Item("DocumentYear")), dt1.Rows(0).Item("DocumentMonth"), dt1.Rows(0).Item("DocumentNumber"))
                     Next i
                 End If
 
