@@ -165,7 +165,7 @@ Public Class PageTests
         Dim b = OpenPage("Vendor1.aspx")
         Assert.Contains("<option value=""3"">Acme Cards Co.</option>", b.Html)
         Dim rows = GridText(b.Post("ListBox1", "3", "btnOK", "ตกลง"))
-        Assert.StartsWith("วันที่|ผู้จำหน่าย|เลขที่เอกสาร|จำนวนเงิน|" & vbLf & "02 Apr 2024||||" & vbLf & "||ยอดรวม|", rows)
+        Assert.StartsWith("วันที่|ผู้จำหน่าย|เลขที่เอกสาร|จำนวนเงิน|" & vbLf & "02 Apr 2024|Acme Cards Co.|16|1,250.00|" & vbLf & "||ยอดรวม|$1,250.00|", rows)
         Assert.DoesNotContain("05 Mar 2024", rows)
     End Sub
 

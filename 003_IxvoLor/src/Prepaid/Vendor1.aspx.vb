@@ -153,9 +153,9 @@ Public Class Vendor1
         ' and".
         pStrSQL1 = "Select DISTINCT vd.VendorID,vd.VendorName,dt.DocumentTypeHeader,doc.DocumentMonth,doc.DocumentYear, " & _
         "doc.DocumentNumber,DATE_FORMAT(doc.DocumentDate,'%d %b %Y')as DocumentDate, FORMAT(SUM(((dd.ProductAmount*dd.ProductPricePerUnit)-dd.ProductDiscount)),2) as Price, " & _
-        "pt.YearSetting,doc.DocumentIDRef " & _
+        "pt.YearSetting,doc.DocumentIDRef,pl.ProductLevelName " & _
         "From ProductLevel pl,Document doc,ProductLevel pd,Vendors vd,DocDetail dd, DocumentType dt,Property pt,VendorGroup vg " & _
-        "Where pl.IsInv = 1 and doc.DocumentTypeID = 2"
+        "Where pl.IsInv = 1 and doc.DocumentTypeID = 2 and pd.ProductLevelID = pl.ProductLevelID"
 
         ' A SelectedIndex of -1 means nothing is picked, and that list then adds no filter.
         If ListBox1.SelectedIndex <> -1 And ListBox2.SelectedIndex <> -1 Then
@@ -171,7 +171,7 @@ Public Class Vendor1
             Next
             ' Each id list ends with a comma that Substring removes. A SelectedIndex other than -1
             ' means at least one item is selected, so the list is never empty here.
-            ChkData = pStrSQL1 & " and vd.VendorID in (" & pStrVendor.Substring(0, pStrVendor.Length - 1) & ") and ProductLevelID in ( " & pStrPL.Substring(0, pStrPL.Length - 1) & ")"
+            ChkData = pStrSQL1 & " and vd.VendorID in (" & pStrVendor.Substring(0, pStrVendor.Length - 1) & ") and pl.ProductLevelID in ( " & pStrPL.Substring(0, pStrPL.Length - 1) & ")"
 
         ElseIf ListBox1.SelectedIndex <> -1 And ListBox2.SelectedIndex = -1 Then
             For Each pI In ListBox1.Items
@@ -187,7 +187,7 @@ Public Class Vendor1
                     pStrPL = pStrPL & pI.Value.ToString & ","
                 End If
             Next
-            ChkData = pStrSQL1 & " and ProductLevelID in ( " & pStrPL.Substring(0, pStrPL.Length - 1) & ")"
+            ChkData = pStrSQL1 & " and pl.ProductLevelID in ( " & pStrPL.Substring(0, pStrPL.Length - 1) & ")"
         ElseIf ListBox1.SelectedIndex = -1 And ListBox2.SelectedIndex = -1 Then
             ChkData = pStrSQL1
 
@@ -256,6 +256,11 @@ Public Class Vendor1
                 Else
                     pDataRow.Item("myDate") = dt.Rows(i).Item("DocumentDate")
                 End If
+                pDataRow.Item("VendorName") = dt.Rows(i).Item("VendorName")
+                pDataRow.Item("ProductLevelName") = dt.Rows(i).Item("ProductLevelName")
+                pDataRow.Item("RecieptNo") = dt.Rows(i).Item("DocumentNumber")
+                pDataRow.Item("Price") = dt.Rows(i).Item("Price")
+                pProductPrice = pProductPrice + CDbl(dt.Rows(i).Item("Price"))
                 j = j + 1
                 pDataTable.Rows.Add(pDataRow)
             Next
