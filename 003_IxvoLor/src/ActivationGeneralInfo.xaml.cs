@@ -131,9 +131,6 @@ namespace IxvoLor
                         },
                 }
             };
-            // The dictionary is replaced here, so the PlusFontSize entry added above is lost and
-            // only ButtonStyle remains.
-            Resources = new ResourceDictionary();
             Resources.Add("ButtonStyle", buttonStyle);
         }
 

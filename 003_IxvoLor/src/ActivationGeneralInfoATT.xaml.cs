@@ -133,7 +133,6 @@ namespace IxvoLor
                 }
             };
 
-            Resources = new ResourceDictionary();
             Resources.Add("ButtonStyle", buttonStyle);
         }
 

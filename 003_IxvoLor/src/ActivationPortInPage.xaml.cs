@@ -193,9 +193,6 @@ namespace IxvoLor
 
                 },
             };
-            // Assigning a new dictionary discards the "PlusFontSize" entry added above, leaving
-            // only the button style.
-            Resources = new ResourceDictionary();
             Resources.Add("ButtonStyle", stylesButton);
         }
 

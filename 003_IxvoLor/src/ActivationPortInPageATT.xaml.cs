@@ -222,9 +222,8 @@ namespace IxvoLor
         /// </summary>
         protected void CreateStyles()
         {
-            // This entry is added to the dictionary created by InitializeComponent, which is
-            // replaced a few lines below, so PlusFontSize does not survive into the final
-            // Resources.
+            // This entry is added to the dictionary created by InitializeComponent, which keeps
+            // it alongside ButtonStyle.
             Resources.Add("PlusFontSize", DependencyService.Get<IFontSize>().GetPlusSize());
             var normalButtonStyle = new Style(typeof(Button));
 
@@ -268,9 +267,6 @@ namespace IxvoLor
             var buttonStyle = normalButtonStyle;
 
 
-            // Replacing Resources drops every resource added before this point on the page,
-            // keeping only ButtonStyle.
-            Resources = new ResourceDictionary();
             Resources.Add("ButtonStyle", buttonStyle);
 
 
