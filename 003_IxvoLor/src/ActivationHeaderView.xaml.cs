@@ -51,6 +51,7 @@ namespace IxvoLor
         public void BuildStepsControl(EActivationStep actual)
         {
             stepsGrid.ColumnDefinitions.Clear();
+            stepsGrid.Children.Clear();
 
             foreach (var step in Steps)
             {
