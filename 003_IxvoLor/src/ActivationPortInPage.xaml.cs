@@ -45,7 +45,7 @@ namespace IxvoLor
             Device.BeginInvokeOnMainThread(async () =>
             {
                 var portInService = new PortInNetwork();
-                CarrierServices = await portInService.GetPortInCarriers(selected.ProductMainCode);
+                CarrierServices = await portInService.GetPortInCarriers(selected.ProductMainCode) ?? new List<CarrierService>();
                 // With no carriers the flow cannot go on: the user is alerted and the page is
                 // removed from the timeout stack and replaced by the previous page.
                 if (CarrierServices == null || !CarrierServices.Any())
@@ -228,7 +228,7 @@ namespace IxvoLor
         }
         private void CreateDetails()
         {
-            keyboard.ActualFace = KeyboardFace.Numeric;
+            keyboard.ActualFace = KeyboardFace.Alpha;
             ProviderPicker.SelectedItem = null;
 
             Details = new List<FormField>
@@ -314,8 +314,8 @@ namespace IxvoLor
                     using (UserDialogs.Instance.Loading("Getting Providers..."))
                     {
                         // Polls every 500 ms until the carrier lookup in the constructor has set
-                        // the list. If the lookup returns null this loop never ends, since the
-                        // constructor leaves the null in place.
+                        // the list. If the lookup returns null the constructor stores an empty
+                        // list instead, so this loop still ends.
                         while (CarrierServices == null)
                         {
                             await Task.Delay(500);
