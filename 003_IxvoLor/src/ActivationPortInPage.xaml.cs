@@ -143,6 +143,8 @@ namespace IxvoLor
                     }
                     OnPropertyChanged("Details");
                     await Task.Delay(250);
+                    normalText = passText.InputData;
+                    textLen = normalText.Length;
                 }
                 if (!string.IsNullOrWhiteSpace(normalText))
                 {

@@ -202,6 +202,10 @@ namespace IxvoLor
                     // The newest character stays readable for 250 ms before the whole value is
                     // masked. Typing "ab" shows "ab", then "••".
                     await Task.Delay(250);
+                    // A key pressed meanwhile (such as DEL) may have changed the value, so the
+                    // mask follows the text as it is now.
+                    normalText = passText.InputData;
+                    length = normalText.Length;
                 }
                 // A whitespace-only value such as the single-space empty marker is copied as is
                 // rather than masked, so an empty password shows no dots.

@@ -53,8 +53,8 @@ namespace IxvoLor {
 		/// </summary>
 		public void PaswordEffect(bool adding = true) {
 			Device.BeginInvokeOnMainThread(async () => {
-				// Length is captured before the delay, so the bullet count matches the input at
-				// the time of the keypress; for "123" this gives three bullets after 250 ms.
+				// Length is read again after the delay, so the bullet count matches the input as it
+				// is then; for "123" this gives three bullets after 250 ms.
 				int index = _inputData.Length;
 				if (!string.IsNullOrWhiteSpace(_inputData) && adding) {
 					// With one character the label is overwritten rather than appended, because it
@@ -66,6 +66,7 @@ namespace IxvoLor {
 					}
 
 					await Task.Delay(250);
+					index = _inputData.Length;
 				}
 
 				// A blank input (the " " placeholder) is shown as is, not as a single bullet.
