@@ -144,9 +144,8 @@ namespace IxvoLor
 				}
 			};
 
-			// This replaces the dictionary built in the constructor, so the font size entries are
-			// dropped and only ButtonStyle remains.
-			Resources = new ResourceDictionary();
+			// This adds to the dictionary built in the constructor, so the font size entries are
+			// kept alongside ButtonStyle.
 			Resources.Add("ButtonStyle", buttonStyle);
 		}
 
