@@ -44,8 +44,8 @@ namespace IxvoLor
         {
             InitializeComponent();
 
-            // Resources is replaced here and again in CreateStyles, which runs later in this
-            // constructor, so these four font entries are dropped and only ButtonStyle remains.
+            // Resources is replaced here; CreateStyles, which runs later in this constructor,
+            // adds ButtonStyle alongside these four font entries.
             Resources = new ResourceDictionary();
             Resources.Add("MediumFontSize", DependencyService.Get<IFontSize>().GetMediumSize());
             Resources.Add("PlusFontSize", DependencyService.Get<IFontSize>().GetPlusSize());
@@ -165,7 +165,6 @@ namespace IxvoLor
             var buttonStyle = normalButtonStyle;
 
 
-            Resources = new ResourceDictionary();
             Resources.Add("ButtonStyle", buttonStyle);
         }
 
