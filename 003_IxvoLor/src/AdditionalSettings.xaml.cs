@@ -189,8 +189,10 @@ namespace IxvoLor
 			if (!ActivatedDemoModeWithInternet && e.Value) {
 				if (await UserDialogs.Instance.ConfirmAsync("Are you sure you want activate this configuration? All interaction with the app will be completely false. You are fully responsible for how you use this application under this configuration.", "Enter on DemoMode")) {
 					ActivatedDemoModeWithInternet = _switch.IsToggled = await ToggleDemoModeWithInternet(status);
+				} else {
+					_switch.IsToggled = false;
 				}
-			} else if (!e.Value) {
+			} else if (!e.Value && ActivatedDemoModeWithInternet) {
 				// Disabling succeeds when the server call returns true, so the result is negated.
 				// On failure the switch and the stored preference stay on.
 				ActivatedDemoModeWithInternet = _switch.IsToggled = !await ToggleDemoModeWithInternet(status);
