@@ -51,8 +51,7 @@ namespace IxvoLor
             }
             else if (IntentAction?.ToUpper() == "START")
             {
-                // A null product command throws here, because ToUpper is called on it without a
-                // null check. An unknown command leaves MainPage unset.
+                // A null or unknown product command falls back to HomePage.
                 ProcessStartIntent(IntentProductCommand); // use start/product for intent
             }
             else if (IntentAction?.ToUpper() == "RELEASE")
@@ -71,7 +70,7 @@ namespace IxvoLor
 
         internal void ProcessStartIntent(string productCommand)
         {
-            switch (productCommand.ToUpper())
+            switch (productCommand?.ToUpper())
             {
                 case "ALL":
                     MainPage = new HomePage();
@@ -119,6 +118,7 @@ namespace IxvoLor
                     });
                     break;
                 default:
+                    MainPage = new HomePage();
                     break;
             }
         }
@@ -146,9 +146,9 @@ namespace IxvoLor
                     // run daily update on clover when not launched by intent
                     if (IntentAction == null && Initializer.IsRunningOnClover)
                     {
-                        // Comparing only DayOfYear means a LastUpdate exactly one year old on the
-                        // same day counts as already updated.
-                        if (Initializer.Merchant.LastUpdate.DayOfYear != DateTime.Now.DayOfYear)
+                        // Comparing the full calendar date so an update from a previous year is not
+                        // counted as today's.
+                        if (Initializer.Merchant.LastUpdate.Date != DateTime.Now.Date)
                         {
                             await Initializer.RunUpdaters(); // run update
                         }

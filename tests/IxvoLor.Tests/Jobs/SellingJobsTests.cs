@@ -62,6 +62,9 @@ namespace IxvoLor.Tests.Jobs
 
             Assert.Contains("ACTION=RELEASE_END TRANSACTIONID= ERROR=200 ERRORMSG= RECEIPT=CORNER MARKET", release);
             Assert.Contains("ORDER: " + order.Groups[1].Value, release);
+
+            // A START without a product opens the home page.
+            Assert.Contains("== HomePage ==", device.Run(Intent + "START", "quit"));
         }
 
         [Fact]
