@@ -32,6 +32,8 @@ namespace IxvoLor
 
 		private int _selectedDeliveryOption;
 
+		private string _nextText;
+
 		public BPBillerDetails BillerDetails
 		{
 			get
@@ -222,6 +224,7 @@ namespace IxvoLor
 			};
 			this._paymentOptions = new List<Tuple<string, BPPaymentOptions, bool>>();
 			this.InitializeComponent();
+			this._nextText = this.buttonNext.Text;
 			this._timer = timer;
 			this._parsedTotal = 0m;
 			this.TitleSize = DependencyService.Get<IFontSize>(DependencyFetchTarget.GlobalInstance).GetPlusSize();
@@ -298,7 +301,7 @@ namespace IxvoLor
 						string text = bpPaymentOptions.PaymentDescription;
 						// After the posting time has passed, the cut-off wording is shown for the
 						// option.
-						if ((billerDetails.PostingDateTime - DateTime.Now).Seconds < 0)
+						if ((billerDetails.PostingDateTime - DateTime.Now).TotalSeconds < 0)
 						{
 							text = bpPaymentOptions.PaymentDescriptionAfterCutOff;
 						}
@@ -449,6 +452,7 @@ namespace IxvoLor
 				base.OnPropertyChanged("Amount");
 				base.OnPropertyChanged("FeeAmount");
 				base.OnPropertyChanged("TotalAmount");
+				this.UpdateNextText();
 				// The backspace handler reads this return value as the current text. With Add and
 				// an empty key it is the unchanged amount; Remove returns $0.00.
 				return (action == EditActions.Add) ? this.FormatCurrency(this._parsedAmount) : this.FormatCurrency(0m);
@@ -481,6 +485,13 @@ namespace IxvoLor
 				return input;
 			}
 			return input.TrimStart(new char[0]);
+		}
+
+		private void UpdateNextText()
+		{
+			bool flag = this._billerDetails.SenderNameRequired && this._parsedAmount >= this._billerDetails.SenderNameAmountRequired;
+			bool extra = this._billerDetails.FormFlag || this._billerDetails.CustomerNameRequired || flag || this._billerDetails.SenderAddressRequired;
+			this.buttonNext.Text = (this._activeField == DataField.Amount && !extra) ? "Pay Bill" : this._nextText;
 		}
 
 		private bool IsFieldEmpty()
@@ -610,8 +621,8 @@ namespace IxvoLor
 
 			// When no extra form follows, this press places the order, so the button is
 			// relabelled.
-			if (this._activeField == DataField.Amount && !this._billerDetails.FormFlag) {
-				buttonNext.Text = "Pay Bill";
+			if (this._activeField == DataField.Amount) {
+				this.UpdateNextText();
 			}
 			base.OnPropertyChanged("AccountConfirmVisible");
 			base.OnPropertyChanged("AmountVisible");
@@ -629,6 +640,7 @@ namespace IxvoLor
 			this.Account = " ";
 			this.AccountConfirm = " ";
 			this.Amount = " ";
+			this.UpdateNextText();
 			base.OnPropertyChanged("AccountConfirmVisible");
 			base.OnPropertyChanged("AmountVisible");
 			base.OnPropertyChanged("IsNextVisible");
