@@ -74,7 +74,7 @@ namespace IxvoLor
             var   categoryInfo    = ((TapableImage)sender).TappedParam as Tuple< ImageSource, string, string>;
 
             // An empty or null ShortName, or a tile with no bound tuple, does nothing on tap.
-            if (categoryInfo?.Item2.Length > 0)
+            if (categoryInfo?.Item2?.Length > 0)
             {
                 Application.Current.MainPage  = new BPSelectBillerPage(categoryInfo.Item2, App.Initializer.TimeoutTimer, categoryInfo.Item3);
             }
@@ -146,25 +146,25 @@ namespace IxvoLor
         {
             var heightCalc = height;
             var widthCalc = width;
-            // The cell count is fixed at 6 whatever "childs" holds.
-            var childsCalc = 6.0;
+            // The cell count is taken from "childs".
+            var childsCalc = (double)childs;
 
-            // First fit: h1 cells across so about 6 roughly square cells fill the area; w1 is the
-            // cell size that fits. For 800x600, h1 = ceil(sqrt(8)) = 3, floor(3*600/800)*3 = 6 is
+            // First fit: h1 cells across so about childs roughly square cells fill the area; w1 is the
+            // cell size that fits. With 6 children at 800x600, h1 = ceil(sqrt(8)) = 3, floor(3*600/800)*3 = 6 is
             // not below 6, so w1 = 800/3.
             var h1 = Math.Ceiling(Math.Sqrt(childsCalc * widthCalc / heightCalc));
             var w1 = (Math.Floor(h1 * heightCalc / widthCalc) * h1) < childsCalc
                             ? heightCalc / (Math.Ceiling(h1 * heightCalc / widthCalc))
                             : widthCalc / h1;
 
-            // Same fit with width and height swapped; for 800x600, h2 = ceil(sqrt(4.5)) = 3,
+            // Same fit with width and height swapped; with 6 children at 800x600, h2 = ceil(sqrt(4.5)) = 3,
             // floor(3*800/600)*3 = 9, so w2 = 600/3.
             var h2 = Math.Ceiling(Math.Sqrt(childsCalc * heightCalc / widthCalc));
             var w2 = (Math.Floor(h2 * widthCalc / heightCalc) * h2) < childsCalc
                             ? widthCalc / (Math.Ceiling(widthCalc * h2 / heightCalc))
                             : heightCalc / h2;
 
-            // For 800x600 this gives (3, 3). A zero width or height makes the cell size infinite
+            // With 6 children at 800x600 this gives (3, 3). A zero width or height makes the cell size infinite
             // or NaN, so the cast result is not meaningful.
             return new Tuple<int, int>((int)(width / w1), (int)(height / w2));
         }
