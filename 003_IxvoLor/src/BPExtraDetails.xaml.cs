@@ -162,7 +162,7 @@ namespace IxvoLor
             {
                 var valueLength = value.Length;
 
-                if(valueLength < _extraDetails[_activeField].MinLength ||  valueLength > _extraDetails[_activeField].MaxLength)
+                if(valueLength < _extraDetails[_activeField].MinLength || (_extraDetails[_activeField].MaxLength != 0 && valueLength > _extraDetails[_activeField].MaxLength))
                 {
                     Application.Current.MainPage.DisplayAlert
                     (
@@ -246,14 +246,14 @@ namespace IxvoLor
             {
                 try
                 {
-                    // If either length fails to parse, the field is added without limits and
-                    // _maxEnabledField is not increased, so Next never reaches it.
+                    // If either length fails to parse, the field is added without limits.
                     _extraDetails.Add(new ExtraDetail{IsEnabled = true, DetailId = DetailType.AltLookup, Label = _billerDetails.AltLookUpLabel, MinLength = int.Parse(_billerDetails.AltLookUpMinLength ?? "0"), MaxLength = int.Parse(_billerDetails.AltLookUpMaxLength ?? "0")});
                     _maxEnabledField++;
                 }
                 catch(Exception)
                 {
                         _extraDetails.Add(new ExtraDetail{IsEnabled = true, DetailId = DetailType.AltLookup, Label = _billerDetails.AltLookUpLabel});
+                        _maxEnabledField++;
                 }
             }
 
