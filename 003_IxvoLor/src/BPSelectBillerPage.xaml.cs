@@ -104,18 +104,22 @@ namespace IxvoLor
 		void SortBillers ()
 		{
 			// Sorting by LongName before grouping keeps each NameSort group in alphabetical order.
+			var term = SearchTerm;
 			var groupedBillers = from biller in from biller in
 				                     from biller in Billers
 				                     orderby biller.LongName
 				                     select biller
-				                     where biller.LongName.Contains (SearchTerm)
+				                     where biller.LongName.Contains (term)
 				                     select biller
 				                     group biller by biller.NameSort into billersGroup
 				                     select new Grouping<string, BPBillerDetails> (billersGroup.Key, billersGroup);
 			// Materialised into a list so the deferred query is not re-run by the Count below or
 			// by the bound list.
-			BillersGrouped = new List<Grouping<string, BPBillerDetails>> (groupedBillers);
+			var result = new List<Grouping<string, BPBillerDetails>> (groupedBillers);
 			Device.BeginInvokeOnMainThread (() => {
+				if (term != SearchTerm)
+					return;
+				BillersGrouped = result;
 				// An empty result reuses the loading label as the "No Billers Found" message.
 				if (BillersGrouped.Count () == 0) {
 					labelLoading.Text = "No Billers Found";

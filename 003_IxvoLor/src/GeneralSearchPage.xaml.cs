@@ -166,13 +166,14 @@ namespace IxvoLor
 			// Sorting by name before grouping keeps each category's items alphabetical. Contains
 			// is case-sensitive, and an empty term matches every item. Items with TypeId 238 are
 			// never listed.
-			ProductsGrouped = Products.OrderBy(product => product.Name).Where(product => product.Name.Contains(SearchTerm) && product.TypeId != 238)
+			var grouped = Products.OrderBy(product => product.Name).Where(product => product.Name.Contains(SearchTerm) && product.TypeId != 238)
 								  .GroupBy(product => product.Category)
 					              .Select((productsGroup) => new Grouping<string, ProductsGeneralSearchVM>(productsGroup.Key, productsGroup))
 								  .ToList();
 
 			Device.BeginInvokeOnMainThread(() =>
 			{
+				ProductsGrouped = grouped;
 				// An empty result keeps the label visible with a message instead of showing an
 				// empty list.
 				if (ProductsGrouped.Count() == 0)

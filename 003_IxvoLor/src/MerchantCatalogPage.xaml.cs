@@ -150,13 +150,14 @@ namespace IxvoLor
         /// </summary>
         private void SortProducts()
         {
-            this.ProductsGrouped = Products
+            var grouped = Products
                                 .OrderBy(product => product.ProductName)
                                 .Where(product => product.ProductName.Contains(SearchTerm))
                                 .Select(product => new Grouping<string, DenominationCommissionVM>(product.ProductName, product.DenominationsComission))
                                 .ToList();
             Device.BeginInvokeOnMainThread(() =>
             {
+                this.ProductsGrouped = grouped;
                 searchLoading.IsRunning = false;
                 listProducts.IsVisible = true;
             });
