@@ -60,10 +60,7 @@ namespace IxvoLor
             CreateStyles();
             InitializePreferences(type);
 
-            Resources = new ResourceDictionary
-            {
-                { "FontMedium", DependencyService.Get<IFontSize>().GetMediumSize()},
-            };
+            Resources["FontMedium"] = DependencyService.Get<IFontSize>().GetMediumSize();
              App.Initializer.MainNavigation.PushTimeout(this);
         }
 
@@ -88,12 +85,12 @@ namespace IxvoLor
             SelectFilterByIndex(selectedIndex);
         }
 
-        private async void OnFilterButtonClicked(object sender, EventArgs args)
+        private void OnFilterButtonClicked(object sender, EventArgs args)
         {
             // Cycles through the filters in list order; with the two filters that gives 0 → 1 → 0.
             selectedIndex = (selectedIndex + 1) % FilterController.Count;
-            // The preference below is written only after this task completes.
-            await System.Threading.Tasks.Task.Run(() => SelectFilterByIndex(selectedIndex));
+            // The preference below is written only after the filter has been selected.
+            SelectFilterByIndex(selectedIndex);
             App.Initializer.Preferences.Put(LastSelectedFilterFullKey, (int)FilterController[selectedIndex].Filter);
         }
 
@@ -192,13 +189,10 @@ namespace IxvoLor
                     new Setter { Property = Button.FontAttributesProperty , Value= FontAttributes.Bold },
                 }
             };
-            Resources = new ResourceDictionary
-            {
-                { "FilterStyle", filterButtonStyle},
-                { "FilterFloatingStyle",filterButtonStyle2},
-                { "SelectedStyle", selectedstyle},
-                { "UnselectedStyle", unSelectedstyle}
-            };
+            Resources["FilterStyle"] = filterButtonStyle;
+            Resources["FilterFloatingStyle"] = filterButtonStyle2;
+            Resources["SelectedStyle"] = selectedstyle;
+            Resources["UnselectedStyle"] = unSelectedstyle;
         }
 
         /// <summary>
