@@ -121,10 +121,14 @@ namespace IxvoLor
                 {
                     return;
                 }
+                if (CashierData[_activeField] == " ")
+                {
+                    CashierData[_activeField] = "";
+                }
                 CashierData[_activeField] += value;
                 // Trimming the number field drops any space key press, so the number never holds
-                // spaces. In the name field only a lone " " is trimmed, which turns the
-                // placeholder left by deleting on an empty field back into "". Spaces inside a
+                // spaces. In the name field only a lone " " is trimmed, so a space typed into an
+                // empty name is dropped. Spaces inside a
                 // name are kept.
                 if(_activeField == 0 || CashierData[_activeField] == " ")
                 {
@@ -147,7 +151,7 @@ namespace IxvoLor
                 else if (CashierData[_activeField].Length == 0)
                 {
                     // Backspace on an empty field stores a single space. The next key press
-                    // removes it again through the Trim above.
+                    // removes it again before appending.
                     CashierData[_activeField] = " ";
                 }
 
@@ -290,7 +294,7 @@ namespace IxvoLor
             {
                 // The length check only repeats the four-character limit from AddCharCommand. The
                 // keypad is numeric at this step, so typed content is assumed to be digits.
-                if (string.IsNullOrEmpty(CashierData[0]) || CashierData[0].Length > 4)
+                if (string.IsNullOrWhiteSpace(CashierData[0]) || CashierData[0].Length > 4)
                 {
                     DisplayAlert("Attention !", "The cashier number MUST be a number between 0 and 9999.", "OK");
                     return;

@@ -86,9 +86,10 @@ namespace IxvoLor.Tests.Jobs
                     PageHost.Press(cashiers, key.ToString());
                 }
                 PageHost.Press(cashiers, " Next ");
-                foreach (var key in "ANA")
+                // A delete on the still empty name leaves no space in front of it.
+                foreach (var key in new[] { "DEL", "A", "N", "A" })
                 {
-                    PageHost.Press(cashiers, key.ToString());
+                    PageHost.Press(cashiers, key);
                 }
                 PageHost.Press(cashiers, " Add Cashier ");
                 PageHost.Settle();
