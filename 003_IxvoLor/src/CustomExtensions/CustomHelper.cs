@@ -2,6 +2,7 @@ using System;
 using System.IO;
 using System.IO.Compression;
 using System.Linq;
+using System.Runtime.CompilerServices;
 using System.Security.Cryptography;
 using System.Text;
 using System.Threading;
@@ -138,18 +139,20 @@ namespace CustomExtensions
                 destinationPath = string.Format("{0}-{1}{2}", targetWithoutExtension, count++, Path.GetExtension(destinationPath));
             }
 
-            var fs = new FileStream(destinationPath, FileMode.Create, FileAccess.Write);
-            byte[] buffer = new byte[256];
-            // Copies from the current stream position in 256-byte chunks until Read returns 0. The
-            // input stream is left open.
-            int length = inputStream.Read(buffer, 0, 256);
-            while (length > 0)
+            using (var fs = new FileStream(destinationPath, FileMode.Create, FileAccess.Write))
             {
-                fs.Write(buffer, 0, length);
-                length = inputStream.Read(buffer, 0, 256);
-            }
+                byte[] buffer = new byte[256];
+                // Copies from the current stream position in 256-byte chunks until Read returns 0. The
+                // input stream is left open.
+                int length = inputStream.Read(buffer, 0, 256);
+                while (length > 0)
+                {
+                    fs.Write(buffer, 0, length);
+                    length = inputStream.Read(buffer, 0, 256);
+                }
 
-            fs.Close();
+                fs.Close();
+            }
             // Only the file name is returned, which may differ from the requested one when a
             // suffix was added.
             return Path.GetFileName(destinationPath);
@@ -158,16 +161,21 @@ namespace CustomExtensions
 
     public static class ViewExtension
     {
-        private static object _tag;
+        private static readonly ConditionalWeakTable<View, object> _tags = new ConditionalWeakTable<View, object>();
 
         public static void SetTag(this View view, object tag)
         {
-            _tag = tag;
+            lock (_tags)
+            {
+                _tags.Remove(view);
+                _tags.Add(view, tag);
+            }
         }
 
         public static object GetTag(this View view)
         {
-            return _tag;
+            object tag;
+            return _tags.TryGetValue(view, out tag) ? tag : null;
         }
     }
 
