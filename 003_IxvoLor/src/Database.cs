@@ -75,7 +75,7 @@ namespace IxvoLor
                     typeof(ProductGrouper),
                 };
 
-            lock (_database)
+            lock (_locker)
             {
                 switch (action)
                 {
@@ -428,7 +428,7 @@ namespace IxvoLor
         {
             lock (_locker)
             {
-                return _database.Table<Product>().OrderBy(x => x.Name);
+                return _database.Table<Product>().OrderBy(x => x.Name).ToList();
             }
         }
 
@@ -464,7 +464,7 @@ namespace IxvoLor
         {
             lock (_locker)
             {
-                return _database.Table<Carrier>().OrderBy(x => x.Name);
+                return _database.Table<Carrier>().OrderBy(x => x.Name).ToList();
             }
         }
 
@@ -481,7 +481,7 @@ namespace IxvoLor
         {
             lock (_locker)
             {
-                return _database.Table<Product>().Where(x => x.CarrierId == carrierId).OrderBy(x => x.Name);
+                return _database.Table<Product>().Where(x => x.CarrierId == carrierId).OrderBy(x => x.Name).ToList();
             }
         }
 
@@ -489,7 +489,7 @@ namespace IxvoLor
         {
             lock (_locker)
             {
-                return _database.Table<Product>().Where(x => x.CarrierId == carrierId && x.Type == type).OrderBy(x => x.Name);
+                return _database.Table<Product>().Where(x => x.CarrierId == carrierId && x.Type == type).OrderBy(x => x.Name).ToList();
             }
         }
 
@@ -624,7 +624,7 @@ namespace IxvoLor
         {
             lock (_locker)
             {
-                return _database.Table<Catalog>().OrderBy(x => x.ProductName);
+                return _database.Table<Catalog>().OrderBy(x => x.ProductName).ToList();
             }
         }
 
@@ -682,7 +682,7 @@ namespace IxvoLor
         {
             lock (_locker)
             {
-                return _database.Table<SalesIndex>().OrderByDescending(x => x.Index);
+                return _database.Table<SalesIndex>().OrderByDescending(x => x.Index).ToList();
             }
         }
 
@@ -783,7 +783,7 @@ namespace IxvoLor
                 foreach (var category in categories)
                 {
                     int dbId = _database.Table<BPCategories>().FirstOrDefault(x => x.ShortName == category.ShortName)?.ID ?? default(int);
-                    if (dbId != default(int)) { _database.Update(category); } else { _database.Insert(category); }
+                    if (dbId != default(int)) { category.ID = dbId; _database.Update(category); } else { _database.Insert(category); }
                 }
             }
         }
@@ -796,6 +796,7 @@ namespace IxvoLor
                 var dbId = (_database.Query<BPBillerDetails>("select * from BPBillerDetails where ShortName == ? limit 1", billerDetails.ShortName)).FirstOrDefault()?.ID ?? default(int);
                 if (dbId != default(int))
                 {
+                    billerDetails.ID = dbId;
                     _database.Update(billerDetails);
                     return dbId;
                 }
@@ -811,7 +812,7 @@ namespace IxvoLor
             lock (_locker)
             {
                 int dbId = (_database.Query<BPPaymentOptions>("select * from BPPaymentOptions where ProductId == ? limit 1", paymentOption.ProductId)).FirstOrDefault()?.ID ?? default(int);
-                if (dbId != default(int)) { _database.Update(paymentOption); } else { _database.Insert(paymentOption); }
+                if (dbId != default(int)) { paymentOption.ID = dbId; _database.Update(paymentOption); } else { _database.Insert(paymentOption); }
                 return paymentOption.ProductId;
             }
         }
@@ -1043,7 +1044,7 @@ namespace IxvoLor
         {
             lock (_locker)
             {
-                return _database.Table<ProductGrouper>().OrderBy(x => x.Name);
+                return _database.Table<ProductGrouper>().OrderBy(x => x.Name).ToList();
             }
         }
     }
