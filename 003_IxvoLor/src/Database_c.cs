@@ -632,12 +632,12 @@ namespace IxvoLor
         }
 
         /// <summary>
-        /// base.GetHashCode gives each instance its own hash, so two equal steps can hash
-        /// differently and a hash-based set or dictionary may treat them as different keys.
+        /// Hashes the Step alone, so two equal steps hash alike and a hash-based set or dictionary
+        /// treats them as the same key.
         /// </summary>
         public override int GetHashCode()
         {
-            return base.GetHashCode();
+            return Step.GetHashCode();
         }
     }
 
