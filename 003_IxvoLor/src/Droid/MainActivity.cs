@@ -23,6 +23,8 @@ namespace IxvoLor.Droid
     {
         CloverMerchantInfoBradcastReceiver receiver;
 
+        EventHandler<RaiseThrowableEventArgs> unhandledExceptionHandler;
+
         // Static, so OnStart and OnStop reach the instance created in the latest OnCreate.
         public static global::Com.Synelio.Epsonsdk.EpsonDiscovery Discovery;
 
@@ -86,7 +88,7 @@ namespace IxvoLor.Droid
                 // scheduled.
                 var pendingIntent = PendingIntent.GetActivity(this, 0, new Intent(this, typeof(MainActivity)), PendingIntentFlags.CancelCurrent);
 
-                AndroidEnvironment.UnhandledExceptionRaiser += (sender, eventArgs) =>
+                unhandledExceptionHandler = (sender, eventArgs) =>
                 {
                     var mgr = (AlarmManager)GetSystemService(Context.AlarmService);
 
@@ -98,6 +100,7 @@ namespace IxvoLor.Droid
 
                         Android.OS.Process.KillProcess(Android.OS.Process.MyPid());
                 };
+                AndroidEnvironment.UnhandledExceptionRaiser += unhandledExceptionHandler;
                 }
 
             // Register local receiver to check
@@ -196,6 +199,12 @@ namespace IxvoLor.Droid
             // activity.
             if (receiver != null)
                 LocalBroadcastManager.GetInstance(this).UnregisterReceiver(receiver);
+
+            if (unhandledExceptionHandler != null)
+            {
+                AndroidEnvironment.UnhandledExceptionRaiser -= unhandledExceptionHandler;
+                unhandledExceptionHandler = null;
+            }
 
 
         }
