@@ -45,9 +45,9 @@ namespace IxvoLor.Droid
                 }
                 else if (action == ACTION_SAVE_CLOVER_LEAD)
                 {
-                    // The task is not awaited, so OnHandleIntent returns at once and the service
-                    // may stop before registration finishes.
-                    var _ = Task.Run(async () => await SaveCloverMerchantAsLead());
+                    // The worker thread waits for the task, so the service stays alive until
+                    // registration finishes.
+                    Task.Run(async () => await SaveCloverMerchantAsLead()).Wait();
                 }
             }
         }
