@@ -24,9 +24,11 @@ namespace IxvoLor.Droid
                 player.Start();
             };
             player.Completion += (sender, e) => {
+                player.Release();
                 tcs.SetResult(true);
             };
             player.SetDataSource(fd.FileDescriptor, fd.StartOffset, fd.Length);
+            fd.Close();
             // Prepare is synchronous, so Prepared fires and playback starts before this returns.
             player.Prepare();
             return tcs.Task;

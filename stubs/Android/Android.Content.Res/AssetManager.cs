@@ -35,6 +35,11 @@ namespace Android.Content.Res
 		public Java.IO.FileDescriptor FileDescriptor { get; }
 		public long StartOffset => 0;
 		public long Length { get; }
+
+		/// <summary>Nothing is held open here; a player that was given the descriptor keeps its own.</summary>
+		public void Close ()
+		{
+		}
 	}
 
 	[Register ("android/content/res/Configuration", DoNotGenerateAcw = true)]

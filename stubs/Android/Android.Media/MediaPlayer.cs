@@ -1,5 +1,6 @@
 // Stand-in for Mono.Android's Android.Media.MediaPlayer: the device has no speaker, so playing a sound file takes
-// no time: Prepare checks the source and raises Prepared, Start plays it to the end and raises Completion.
+// no time: Prepare checks the source and raises Prepared, Start plays it to the end and raises Completion;
+// Release drops the source.
 using System;
 using System.IO;
 using Android.Runtime;
@@ -29,5 +30,7 @@ namespace Android.Media
 		}
 
 		public void Start () => Completion?.Invoke (this, EventArgs.Empty);
+
+		public void Release () => source = null;
 	}
 }
