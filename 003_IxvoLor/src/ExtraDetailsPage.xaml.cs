@@ -156,8 +156,8 @@ namespace IxvoLor
         }
 
         /// <summary>
-        /// The order goes on only after validation; the current phone text, leading space included,
-        /// is copied onto the shared order request.
+        /// The order goes on only after validation; the current phone text, without surrounding
+        /// spaces, is copied onto the shared order request.
         /// </summary>
         void ContinueClicked(object sender, EventArgs args)
         {
@@ -166,17 +166,17 @@ namespace IxvoLor
                 return;
             }
 
-            orderRequest.SenderPhoneNumber = this.PhoneNumber;
+            orderRequest.SenderPhoneNumber = this.PhoneNumber?.Trim();
             Application.Current.MainPage = new PlaceOrderPage(null, orderRequest);
         }
 
         /// <summary>
-        /// Only length is checked: under 8 characters shows an alert and fails. With the leading
-        /// space, 7 typed digits give 8 characters and pass.
+        /// Only length is checked, ignoring surrounding spaces: under 8 characters shows an alert
+        /// and fails.
         /// </summary>
         bool ValidatePhoneNumber(string phoneNumber)
         {
-            if (phoneNumber?.Length < 8)
+            if (phoneNumber?.Trim().Length < 8)
             {
                 DisplayAlert("Invalid Phone Number !", "You need to enter a valid phone number.\n\nUse the keypad on your screen to type the digits of the phone you would like to reload.", "OK");
                 return false;
