@@ -199,7 +199,7 @@ namespace IxvoLor
                 });
             }
 
-            int rowCount = (int)Math.Truncate((double)topProducts.Products.Count / (double)columnCount);
+            int rowCount = (int)Math.Ceiling((double)topProducts.Products.Count / (double)columnCount);
             for (var i = 0; i < rowCount; i++)
             {
                 gridTopProducts.RowDefinitions.Add(new RowDefinition
