@@ -54,8 +54,9 @@ namespace IxvoLor
                     CachePolicy = new RequestCachePolicy(RequestCacheLevel.NoCacheNoStore)
                 })
                 {
-                    // The file is written in this handler, so write errors are swallowed here and
-                    // never reach the returned tuple.
+                    // The file is written in this handler; write errors are passed back through
+                    // written and reach the returned tuple.
+                    var written = new TaskCompletionSource<bool>();
                     client.DownloadDataCompleted += async (s, e) =>
                     {
                         if (e.Error == null)
@@ -67,9 +68,12 @@ namespace IxvoLor
                                 {
                                     await file.WriteAsync(data, 0, data.Length);
                                 }
+                                written.TrySetResult(true);
                             }
-                            catch (Exception)
-                            { }
+                            catch (Exception ex)
+                            {
+                                written.TrySetException(ex);
+                            }
                         }
                     };
 
@@ -84,6 +88,8 @@ namespace IxvoLor
                     // client that has already finished.
                     using (timer)
                         await client.DownloadDataTaskAsync(new Uri(remotePath));
+
+                    await written.Task;
 
                     return new Tuple<string, string, Exception>(remotePath, localPath, null);
                 }
