@@ -33,6 +33,7 @@ namespace IxvoLor
         public async Task GetMerchantInvoiceDetails(MerchantInvoice mi, DateTime startDate, DateTime endDate)
         {
             invoiceDetailsList.IsVisible = false;
+            invoiceDetailsNo.Text = invoiceDetailsDate.Text = "";
             detailsLoading.IsRunning = true;
 
             MerchantBilling mp = new MerchantBilling();
@@ -67,8 +68,6 @@ namespace IxvoLor
             }
 
             detailsLoading.IsRunning = false;
-
-            invoiceDetailsList.IsVisible = true;
         }
 
         public void InvoiceDetailsVisible(bool visible)

@@ -154,8 +154,8 @@ namespace IxvoLor
 
         public async void GetMerchantInvoices()
         {
-            // The spinner is shown and the list hidden while loading; both are restored on every
-            // path that doesn't throw.
+            // The spinner is shown and the list hidden while loading; the spinner stops on every
+            // path that doesn't throw, and the list shows again only with a loaded result.
             ivoicesLoading.IsRunning = true;
             invoicesList.IsVisible = false;
 
@@ -180,7 +180,7 @@ namespace IxvoLor
                     SelectFirstInvoice();
             }
             ivoicesLoading.IsRunning = false;
-            invoicesList.IsVisible = true;
+            invoicesList.IsVisible = invoicesResponse?.Status == 200 && data?.Invoices != null;
         }
 
         public void OnItemSelected(object sender, SelectedItemChangedEventArgs args)
