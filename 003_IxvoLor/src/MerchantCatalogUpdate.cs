@@ -48,10 +48,10 @@ namespace IxvoLor
                     DependencyService.Get<ILog>().Info($"Download Time: {Environment.TickCount - start}ms");
 
                     // Check webapi resonse status for validation
-                    if (catalog.Status != 200)
+                    if (catalog?.Status != 200)
                     {
                         // Returning here leaves the stored catalog unchanged.
-                        await Application.Current.MainPage.DisplayAlert("Web api error", $"ERROR: {catalog.ErrorMessage}", "Accept");
+                        await Application.Current.MainPage.DisplayAlert("Web api error", $"ERROR: {catalog?.ErrorMessage}", "Accept");
                         return;
                     }
 
