@@ -28,7 +28,7 @@ namespace IxvoLor
 				new Setter { Property = Button.TextColorProperty, Value = Color.Black },
 				new Setter { Property = Button.BorderColorProperty, Value = Color.FromHex("#d7d7d7")},
 				new Setter { Property = Button.BackgroundColorProperty, Value = Color.FromHex("#f7f7f7")},
-				new Setter { Property = Button.FontFamilyProperty, Value = FontAttributes.Italic},
+				new Setter { Property = Button.FontAttributesProperty, Value = FontAttributes.Italic},
 				new Setter { Property = Button.BorderWidthProperty, Value = 1 },
 				new Setter { Property = Button.BorderRadiusProperty, Value = 1 } }
 			};
