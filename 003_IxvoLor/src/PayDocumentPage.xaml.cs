@@ -361,6 +361,17 @@ namespace IxvoLor
                         else
                         {
                             PaymentOptions.Add(new Tuple<bool, string>(false, ""));
+
+                            // Nothing is payable, so the page stays in lookup mode.
+                            if (AmountList[0] == 0M)
+                            {
+                                KeyboardVisible = true;
+                                AmountVisible = !KeyboardVisible;
+                                PaymentVisible = false;
+                                buttonNext.Text = AppResource.Get_Documents;
+                                WakeUpInterface();
+                                return;
+                            }
                         }
 
 
@@ -591,7 +602,10 @@ namespace IxvoLor
                     {
                         DocInfoResponse = new SunPassDocsInfoResponse
                         {
-                            StatusCode = response.ResponseCode,
+                            StatusCode = response.ResponseParameters == null
+                                         && (response.ResponseCode == 0 || response.ResponseCode == (int)TollMessageCodes.ThereAreMoreThanOneInquiryToBePerformedWithDocumentNumbersMatchingTheDocumentNumberInput)
+                                ? -1
+                                : response.ResponseCode,
                             ErrorMessage = response.ResponseDescription + ". \n\n"
                                            + response.ResponseParameters?.MessageFromTollAuthority
                         };

@@ -339,7 +339,7 @@ namespace IxvoLor
                                MerchantPassword = ""
                            });
 
-                           if (_infoRequest.TransInfoResponse.ResponseCode != 0)
+                           if (_infoRequest.TransInfoResponse.ResponseCode != 0 || _infoRequest.TransInfoResponse.ResponseParameters == null)
                            {
                                var description = _infoRequest.TransInfoResponse.ResponseDescription;
                                await Application.Current.MainPage.DisplayAlert(IxvoLor.Resx.AppResource.Network_Error, IxvoLor.Resx.AppResource.There_was_an_error_retrieving_your_balance_from_the_server + "\n" + description, IxvoLor.Resx.AppResource.Accept);
