@@ -61,12 +61,12 @@ namespace IxvoLor
             var merchantBillingInfoService = new MerchantBilling();
             var response = await merchantBillingInfoService.GetMerchantBillingInfo();
             var merchantBillingInfo = response;
-            var data = merchantBillingInfo.Data;
+            var data = merchantBillingInfo?.Data;
 
             if (merchantBillingInfo?.Status != 200)
             {
                 await Application.Current.MainPage.DisplayAlert("Error",
-                                                                merchantBillingInfo.ErrorMessage,
+                                                                merchantBillingInfo?.ErrorMessage,
                                                                 "Accept");
             }
             else if (data != null)

@@ -161,13 +161,13 @@ namespace IxvoLor
 
             var merchantBilling = new MerchantBilling();
 
-            // Status is read through ?. so a null response reaches the error branch, and
-            // ErrorMessage is then read from that null response.
+            // Status and ErrorMessage are read through ?. so a null response reaches the error
+            // branch.
             MerchantInvoicesResponse invoicesResponse = await merchantBilling.GetMerchantInvoices(StartDate, EndDate);
             var data = invoicesResponse?.Data;
             if (invoicesResponse?.Status != 200)
             {
-                await WebServerError(invoicesResponse.ErrorMessage);
+                await WebServerError(invoicesResponse?.ErrorMessage);
             }
             else if (data?.Invoices != null)
             {

@@ -66,7 +66,7 @@ namespace IxvoLor
 					if (result?.Status != 200)
 					{
 						loading.Hide();
-						await WebServerError(result.ErrorMessage);
+						await WebServerError(result?.ErrorMessage);
 					}
 					else if (orders?.Count > 0)
 					{
@@ -178,13 +178,14 @@ namespace IxvoLor
 		{
 			// Tapping the selected order's own checkbox forces it back to checked. Another order's
 			// checkbox clears the previous flag and makes that order the selection.
-			if (selected.Equals((sender as XLabs.Forms.Controls.CheckBox).BindingContext as PendingOrder))
+			if (selected != null && selected.Equals((sender as XLabs.Forms.Controls.CheckBox).BindingContext as PendingOrder))
 			{
 				(sender as XLabs.Forms.Controls.CheckBox).Checked = true;
 			}
 			else
 			{
-				selected.ToRelease = false;
+				if (selected != null)
+					selected.ToRelease = false;
 				selected = (sender as XLabs.Forms.Controls.CheckBox).BindingContext as PendingOrder;
 			}
 		}
