@@ -513,7 +513,7 @@ namespace IxvoLor
                 // already reported them above.
                 if (App.IntentAction == null && !App.Initializer.IsRunningOnClover)
                 {
-                    DisplayErrorMessage("ERROR: " + e.Message);
+                    DisplayErrorMessage(e.Message.StartsWith("ERROR: ", StringComparison.Ordinal) ? e.Message : "ERROR: " + e.Message);
                 }
             }
 
@@ -1107,13 +1107,20 @@ namespace IxvoLor
                                         await DisplayAlert("Error", "Cannot print now, Take a picture of this receipt and show it to the cashier.", "OK");   
                                     }
                                     
-                                    // Disconnects after every attempt, so the next order connects
-                                    // again.
-                                    _printer.Disconnect();
                                 }
                                 catch (Exception e)
                                 {
                                     await DisplayAlert("Error", e.Message, "OK");
+                                }
+                                finally
+                                {
+                                    // Disconnects after every attempt, so the next order connects
+                                    // again.
+                                    try
+                                    {
+                                        _printer.Disconnect();
+                                    }
+                                    catch { }
                                 }
                             }
                             else if (_printerStar.PrinterPortName != null)
