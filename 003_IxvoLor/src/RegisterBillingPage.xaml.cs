@@ -207,11 +207,10 @@ namespace IxvoLor
         {
             if (BillingInfo != null)
             {
-                // When BillingInfo is present its values may be null, which would replace the
-                // blank marker. The next key press then appends to null, and DeleteCharCommand
-                // would throw on .Length.
-                Details[0].InputData = BillingInfo.RoutingNumber;
-                Details[1].InputData = BillingInfo.AccountNumber;
+                // When BillingInfo is present its values may be null; those fall back to the
+                // blank marker so DeleteCharCommand always sees a string.
+                Details[0].InputData = BillingInfo.RoutingNumber ?? " ";
+                Details[1].InputData = BillingInfo.AccountNumber ?? " ";
             }
         }
         

@@ -275,9 +275,8 @@ namespace IxvoLor
         
         /// <summary>
         /// async void: callers do not wait for it. Task.Yield lets the constructor or OnAppearing
-        /// return first. The profile branch sets the fields on the main thread after the final
-        /// OnPropertyChanged has already fired, so those values show up on the next change
-        /// notification.
+        /// return first. The profile branch sets the fields on the main thread and raises its own
+        /// change notification once they are filled.
         /// </summary>
         protected async void LoadMerchantInformation()
         {
@@ -285,16 +284,16 @@ namespace IxvoLor
             
             if (AccountInfo != null)
             {
-                // Values from AccountInfo may be null and replace the blank marker. A null field
-                // would then break DeleteCharCommand and the Contains call in
-                // SaveAccountInformation.
-                _extraDetails[0].InputData = AccountInfo.BusinessName;
-                _extraDetails[1].InputData = AccountInfo.Phone;
-                _extraDetails[2].InputData = AccountInfo.Zip;
-                _extraDetails[3].InputData = AccountInfo.Email;
-                _extraDetails[4].InputData = AccountInfo.ContactName;
-                _extraDetails[5].InputData = AccountInfo.ResaleCertificate;
-                _extraDetails[6].InputData = AccountInfo.PromoCodeText();
+                // Values from AccountInfo may be null; those fall back to the blank marker so
+                // DeleteCharCommand and the Contains call in SaveAccountInformation always see a
+                // string.
+                _extraDetails[0].InputData = AccountInfo.BusinessName ?? " ";
+                _extraDetails[1].InputData = AccountInfo.Phone ?? " ";
+                _extraDetails[2].InputData = AccountInfo.Zip ?? " ";
+                _extraDetails[3].InputData = AccountInfo.Email ?? " ";
+                _extraDetails[4].InputData = AccountInfo.ContactName ?? " ";
+                _extraDetails[5].InputData = AccountInfo.ResaleCertificate ?? " ";
+                _extraDetails[6].InputData = AccountInfo.PromoCodeText() ?? " ";
             }
             else if (App.Initializer.IsRunningOnClover)
             {
@@ -323,6 +322,8 @@ namespace IxvoLor
 
                         // Keeps only the first space-separated word of the trimmed email.
                         _extraDetails[3].InputData = merchant.CloverAccountInfo.Email.Trim().Split(' ').FirstOrDefault() ?? " ";
+
+                        OnPropertyChanged(nameof(Details));
                     });
                 }
             }
