@@ -87,7 +87,10 @@ namespace IxvoLor
         {
             AddCharCommand = new Command<string>(async value => {
                 SearchTerm += value;
-                await Task.Run(() => SortCountries());
+                var term = SearchTerm;
+                var grouped = await Task.Run(() => GroupCountries(term));
+                if (term == SearchTerm)
+                    CountriesGrouped = grouped;
                 _timer.Reset();
             });
 
@@ -102,7 +105,10 @@ namespace IxvoLor
                     {
                         SearchTerm = SearchTerm.Substring(0, SearchTerm.Length - 1);
                     }
-                    await Task.Run(() => SortCountries());
+                    var term = SearchTerm;
+                    var grouped = await Task.Run(() => GroupCountries(term));
+                    if (term == SearchTerm)
+                        CountriesGrouped = grouped;
                 }
                 _timer.Reset();
             });
@@ -110,9 +116,14 @@ namespace IxvoLor
 
         private void SortCountries()
         {
-            CountriesGrouped = new List<Grouping<string, Country>>(Countries
+            CountriesGrouped = GroupCountries(SearchTerm);
+        }
+
+        private List<Grouping<string, Country>> GroupCountries(string term)
+        {
+            return new List<Grouping<string, Country>>(Countries
                                                                 .OrderBy(country => country.Name)
-                                                                .Where(country => country.Name.ToUpper().Contains(SearchTerm))
+                                                                .Where(country => country.Name.ToUpper().Contains(term))
                                                                 .GroupBy(country => country.NameSort)
                                                                 .Select(countryGroup => new Grouping<string, Country>(countryGroup.Key, countryGroup)));
         }
