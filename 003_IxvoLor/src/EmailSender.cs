@@ -29,14 +29,13 @@ namespace IxvoLor
                 try
                 {
                     client.Headers.Add(HttpRequestHeader.ContentType, "application/json");
+                    string responseJson = null;
 
                     client.UploadStringCompleted += (object sender, UploadStringCompletedEventArgs e) =>
                     {
                         if (e.Error == null)
                         {
-                            var response = JsonConvert.DeserializeObject<CommandResponse>(e.Result);
-
-                            SuccessfullySent = response.Status == 200;
+                            responseJson = e.Result;
                         }
                     };
 
@@ -48,6 +47,9 @@ namespace IxvoLor
                             Subject = subject,
                             To = to
                         }));
+                    var response = JsonConvert.DeserializeObject<CommandResponse>(responseJson);
+
+                    SuccessfullySent = response.Status == 200;
                 }
                 catch (Exception)
                 {

@@ -26,12 +26,13 @@ namespace IxvoLor
                 using (var client = new GZipWebClient())
                 {
                     client.Headers.Add(HttpRequestHeader.ContentType, "application/json");
-                    // This handler fills catalog, which stays null when the request reports an
+                    // This handler keeps the body, which stays null when the request reports an
                     // error.
+                    string responseJson = null;
                     client.UploadStringCompleted += (sender, e) =>
                     {
                         if (e.Error == null)
-                            catalog = JsonConvert.DeserializeObject<MerchantCatalogResponse>(e.Result);
+                            responseJson = e.Result;
                     };
 
                     // TickCount counts milliseconds, so a start of 1000 and an end of 1350 log
@@ -44,6 +45,7 @@ namespace IxvoLor
                             merchantId,
                             terminalId,
                         }));
+                    catalog = JsonConvert.DeserializeObject<MerchantCatalogResponse>(responseJson);
 
                     DependencyService.Get<ILog>().Info($"Download Time: {Environment.TickCount - start}ms");
 

@@ -42,7 +42,13 @@ namespace IxvoLor
                     {
                         if (e.Error == null) //All fine
                         {
-                            portInCarriers = JsonConvert.DeserializeObject<List<CarrierService>>(e.Result);
+                            try
+                            {
+                                portInCarriers = JsonConvert.DeserializeObject<List<CarrierService>>(e.Result);
+                            }
+                            catch (Exception)
+                            {
+                            }
                         }
                     };
                     var request = new PortInCarriersRequest

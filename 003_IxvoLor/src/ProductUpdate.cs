@@ -32,12 +32,12 @@ namespace IxvoLor
 
                 using (var client = new GZipWebClient())
                 {
+                    byte[] responseData = null;
                     client.DownloadDataCompleted += (sender, e) =>
                     {
                         if (e.Error == null)
                         {
-                            products = JsonConvert.DeserializeObject<List<ProductResponse>>(Encoding.Default.GetString(e.Result));
-                            SanitizeCarriersName(products);
+                            responseData = e.Result;
                         }
                     };
 
@@ -46,6 +46,8 @@ namespace IxvoLor
                     
                     int time = System.Environment.TickCount;
                     await client.DownloadDataTaskAsync(new Uri(string.Format("{0}/api/products?merchantId={1}&productType={2}", "http://update.example", merchantId, (int)productType)));
+                    products = JsonConvert.DeserializeObject<List<ProductResponse>>(Encoding.Default.GetString(responseData));
+                    SanitizeCarriersName(products);
                     Xamarin.Forms.DependencyService.Get<ILog>().Info("(" + productType.ToString() + ")" + " Download Time: " + (System.Environment.TickCount - time).ToString() + "ms");
 
                     await Task.Run(() =>
@@ -87,17 +89,19 @@ namespace IxvoLor
                 List<SalesIndexResponse> indexes = null;
                 using (var client = new System.Net.WebClient())
                 {
+                    byte[] responseData = null;
                     client.DownloadDataCompleted += (sender, e) =>
                     {
                         if (e.Error == null)
                         {
-                            indexes = JsonConvert.DeserializeObject<List<SalesIndexResponse>>(Encoding.Default.GetString(e.Result));
+                            responseData = e.Result;
                         }
                     };
 
 
                     int time = System.Environment.TickCount;
                     await client.DownloadDataTaskAsync(new Uri(string.Format("{0}/api/merchants/IndexByMerchant/?merchantId={1}", "http://update.example", this._merchantId)));
+                    indexes = JsonConvert.DeserializeObject<List<SalesIndexResponse>>(Encoding.Default.GetString(responseData));
                     Xamarin.Forms.DependencyService.Get<ILog>().Info("Download Time: " + (System.Environment.TickCount - time).ToString() + "ms");
 
                     await Task.Run(() =>
@@ -122,17 +126,19 @@ namespace IxvoLor
                 List<ProductGrouperResponse> groupers = null;
                 using (var client = new System.Net.WebClient())
                 {
+                    byte[] responseData = null;
                     client.DownloadDataCompleted += (sender, e) =>
                     {
                         if (e.Error == null)
                         {
-                            groupers = JsonConvert.DeserializeObject<List<ProductGrouperResponse>>(Encoding.Default.GetString(e.Result));
+                            responseData = e.Result;
                         }
                     };
 
 
                     int time = System.Environment.TickCount;
                     await client.DownloadDataTaskAsync(new Uri(string.Format("{0}/api/products/activegroupers/?merchantId={1}", "http://update.example", this._merchantId)));
+                    groupers = JsonConvert.DeserializeObject<List<ProductGrouperResponse>>(Encoding.Default.GetString(responseData));
                     Xamarin.Forms.DependencyService.Get<ILog>().Info("Download Time: " + (System.Environment.TickCount - time).ToString() + "ms");
 
                     await Task.Run(() =>

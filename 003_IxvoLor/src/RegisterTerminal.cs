@@ -223,13 +223,14 @@ namespace IxvoLor
                     client.Headers.Add(HttpRequestHeader.Authorization, info);
                     client.Headers.Add(HttpRequestHeader.ContentType, "application/json");
 
-                    // A failed upload leaves the result false instead of throwing here; a body
-                    // that does not fit BaseResponse can throw inside this handler.
+                    // A failed upload leaves the body null instead of throwing here; a body that
+                    // does not fit BaseResponse throws after the await and reaches the catch.
+                    string responseJson = null;
                     client.UploadStringCompleted += (sender, e) =>
                     {
                         if (e.Error == null)
                         {
-                            validationResult = JsonConvert.DeserializeObject<BaseResponse<bool>>(e.Result).Data;
+                            responseJson = e.Result;
                         }
                     };
 
@@ -244,6 +245,7 @@ namespace IxvoLor
                         SerialNumber = App.Initializer.Merchant.SerialNumber
                     });
                     await client.UploadStringTaskAsync(new System.Uri("https://merchant-api.example/api/Check/ValidateAccount"), "POST", merchantInfo);
+                    validationResult = JsonConvert.DeserializeObject<BaseResponse<bool>>(responseJson).Data;
                     return validationResult;
                 }
                 catch (System.Exception ex)
@@ -330,14 +332,13 @@ namespace IxvoLor
                     bool result = false;
 
                     client.Headers.Add(HttpRequestHeader.ContentType, "application/json");
+                    string responseJson = null;
 
                     client.UploadStringCompleted += (sender, e) =>
                     {
                         if (e.Error == null)
                         {
-                            // bool.Parse accepts only "true" or "false", ignoring case and
-                            // whitespace.
-                            result = bool.Parse(e.Result);
+                            responseJson = e.Result;
                         }
                     };
 
@@ -347,6 +348,9 @@ namespace IxvoLor
                         DebitedAmount = debitedAmount
                     });
                     await client.UploadStringTaskAsync(new System.Uri("https://billing-api.example/api/Check/CheckBilling"), "POST", accountInfo);
+                    // bool.Parse accepts only "true" or "false", ignoring case and
+                    // whitespace.
+                    result = bool.Parse(responseJson);
                     return result;
                 }
                 catch (System.Exception ex)

@@ -70,18 +70,20 @@ namespace IxvoLor
                 try
                 {
                     client.Headers.Add(HttpRequestHeader.ContentType, "application/json");
+                    string responseJson = null;
 
                     client.UploadStringCompleted += (object sender, UploadStringCompletedEventArgs e) =>
                     {
                         if (e.Error == null)
                         {
-                            OrderResponse = JsonConvert.DeserializeObject<AddOrderResponse>(e.Result);
-
-                            App.Initializer.UpdateDateTime = OrderResponse.UpdateNeeded.HasValue ? OrderResponse.UpdateNeeded.GetValueOrDefault() : App.Initializer.UpdateDateTime;
+                            responseJson = e.Result;
                         }
                     };
 
                     await client.UploadStringTaskAsync(new Uri("http://api.prepaid-backend.example/api/orders/addorder"), "POST", JsonConvert.SerializeObject(_addOrderRequest));
+                    OrderResponse = JsonConvert.DeserializeObject<AddOrderResponse>(responseJson);
+
+                    App.Initializer.UpdateDateTime = OrderResponse.UpdateNeeded.HasValue ? OrderResponse.UpdateNeeded.GetValueOrDefault() : App.Initializer.UpdateDateTime;
                 }
                 catch (Exception ex)
                 {
@@ -101,18 +103,20 @@ namespace IxvoLor
                 try
                 {
                     client.Headers.Add(HttpRequestHeader.ContentType, "application/json");
+                    string responseJson = null;
                     client.UploadStringCompleted += (object sender, UploadStringCompletedEventArgs e) =>
                     {
                         if (e.Error == null)
                         {
-                            OrderResponse = JsonConvert.DeserializeObject<AddOrderResponse>(e.Result);
-
-                            App.Initializer.UpdateDateTime = OrderResponse.UpdateNeeded.HasValue ? OrderResponse.UpdateNeeded.GetValueOrDefault() : App.Initializer.UpdateDateTime;
+                            responseJson = e.Result;
                         }
                     };
 
                     string json = JsonConvert.SerializeObject(_addSimOrderRequest);
                     await client.UploadStringTaskAsync(new Uri("http://api.prepaid-backend.example/api/v2/orders/addactivatesimorder"), "POST", json);
+                    OrderResponse = JsonConvert.DeserializeObject<AddOrderResponse>(responseJson);
+
+                    App.Initializer.UpdateDateTime = OrderResponse.UpdateNeeded.HasValue ? OrderResponse.UpdateNeeded.GetValueOrDefault() : App.Initializer.UpdateDateTime;
                 }
                 catch (Exception)
                 {
@@ -133,18 +137,20 @@ namespace IxvoLor
                 try
                 {
                     client.Headers.Add(HttpRequestHeader.ContentType, "application/json");
+                    string responseJson = null;
 
                     client.UploadStringCompleted += (object sender, UploadStringCompletedEventArgs e) =>
                     {
                         if (e.Error == null)
                         {
-                            OrderResponse = JsonConvert.DeserializeObject<ExecuteOrderResponse>(e.Result);
-
-                            App.Initializer.UpdateDateTime = OrderResponse.UpdateNeeded.HasValue ? OrderResponse.UpdateNeeded.GetValueOrDefault() : App.Initializer.UpdateDateTime;
+                            responseJson = e.Result;
                         }
                     };
 
                     await client.UploadStringTaskAsync(new Uri("http://api.prepaid-backend.example/api/orders/executeorder"), "POST", JsonConvert.SerializeObject(_executeOrderRequest));
+                    OrderResponse = JsonConvert.DeserializeObject<ExecuteOrderResponse>(responseJson);
+
+                    App.Initializer.UpdateDateTime = OrderResponse.UpdateNeeded.HasValue ? OrderResponse.UpdateNeeded.GetValueOrDefault() : App.Initializer.UpdateDateTime;
                 }
                 catch (Exception ex)
                 {
@@ -171,20 +177,22 @@ namespace IxvoLor
                     try
                     {
                         client.Headers.Add(HttpRequestHeader.ContentType, "application/json");
+                        string responseJson = null;
 
                         client.UploadStringCompleted += (object sender, UploadStringCompletedEventArgs e) =>
                         {
                             if (e.Error == null)
                             {
-                                OrderResponse = JsonConvert.DeserializeObject<CommandResponse>(e.Result);
-
-                                App.Initializer.UpdateDateTime = OrderResponse.UpdateNeeded.HasValue ? OrderResponse.UpdateNeeded.GetValueOrDefault() : App.Initializer.UpdateDateTime;
+                                responseJson = e.Result;
                             }
                         };
 
                         await client.UploadStringTaskAsync(new Uri("http://api.prepaid-backend.example/api/Sales/GetPaxTerminalSales"),
                                            "POST",
                                            JsonConvert.SerializeObject(_reportRequest));
+                        OrderResponse = JsonConvert.DeserializeObject<CommandResponse>(responseJson);
+
+                        App.Initializer.UpdateDateTime = OrderResponse.UpdateNeeded.HasValue ? OrderResponse.UpdateNeeded.GetValueOrDefault() : App.Initializer.UpdateDateTime;
                     }
                     catch (Exception ex)
                     {

@@ -37,7 +37,16 @@ namespace IxvoLor
                     client.UploadStringCompleted += (sender, e) =>
                     {
                         if (e.Error == null)
-                            PlansProductsResponse = JsonConvert.DeserializeObject<ComcastPlansProductsResponse>(e.Result);
+                        {
+                            try
+                            {
+                                PlansProductsResponse = JsonConvert.DeserializeObject<ComcastPlansProductsResponse>(e.Result);
+                            }
+                            catch (Exception ex)
+                            {
+                                PlansProductsResponse = new ComcastPlansProductsResponse { Status = -1, ErrorMessage = ex.Message };
+                            }
+                        }
                     };
                     await client.UploadStringTaskAsync(new Uri("https://bsapi.backoffice.example/api/comcast/GetPlansAvailable"), "POST",
                         JsonConvert.SerializeObject(request));
@@ -75,11 +84,12 @@ namespace IxvoLor
                 using (var client = new WebClient())
                 {
                     client.Headers.Add(HttpRequestHeader.ContentType, "application/json");
+                    string responseJson = null;
                     client.UploadStringCompleted += (sender, e) =>
                     {
                         if (e.Error == null)
                         {
-                            merchantBillingInfo = JsonConvert.DeserializeObject<MerchantBillingInfoResponse>(e.Result);
+                            responseJson = e.Result;
                         }
                     };
                     await client.UploadStringTaskAsync(new Uri("https://bsapi.backoffice.example/api/merchant/GetMerchantFinancialInfo"), "POST",
@@ -89,6 +99,7 @@ namespace IxvoLor
                             MerchantId = App.Initializer.Merchant.MerchantId,
                             TerminalId = App.Initializer.Merchant.TerminalId
                         }));
+                    merchantBillingInfo = JsonConvert.DeserializeObject<MerchantBillingInfoResponse>(responseJson);
                 }
             }
             catch (Exception ex)
@@ -113,11 +124,12 @@ namespace IxvoLor
                 using (var client = new WebClient())
                 {
                     client.Headers.Add(HttpRequestHeader.ContentType, "application/json");
+                    string responseJson = null;
                     client.UploadStringCompleted += (sender, e) =>
                     {
                         if (e.Error == null)
                         {
-                            merchantInvoices = JsonConvert.DeserializeObject<MerchantInvoicesResponse>(e.Result);
+                            responseJson = e.Result;
                         }
                     };
                     // The dates are serialized by Newtonsoft.Json in its default ISO 8601 form,
@@ -131,6 +143,7 @@ namespace IxvoLor
                             StartDate = startDate,
                             EndDate = endDate
                         }));
+                    merchantInvoices = JsonConvert.DeserializeObject<MerchantInvoicesResponse>(responseJson);
                 }
             }
             catch (Exception ex)
@@ -157,11 +170,12 @@ namespace IxvoLor
                 using (var client = new WebClient())
                 {
                     client.Headers.Add(HttpRequestHeader.ContentType, "application/json");
+                    string responseJson = null;
                     client.UploadStringCompleted += (sender, e) =>
                     {
                         if (e.Error == null)
                         {
-                            merchantInvoices = JsonConvert.DeserializeObject<MerchantInvoicesResponse>(e.Result);
+                            responseJson = e.Result;
                         }
                     };
                     await client.UploadStringTaskAsync(new Uri("https://bsapi.backoffice.example/api/merchant/GetMerchantInvoiceDetails"), "POST",
@@ -174,6 +188,7 @@ namespace IxvoLor
                             EndDate = endDate,
                             InvoiceNumber = invoiceNumber
                         }));
+                    merchantInvoices = JsonConvert.DeserializeObject<MerchantInvoicesResponse>(responseJson);
                 }
             }
             catch (Exception ex)
