@@ -37,14 +37,14 @@ namespace XLabs.Forms.Controls
         {
             base.OnElementChanged(e);
 
-            // Any change that has an old element, or has no new element, only detaches the old one
-            // and returns.
-            if (e.OldElement != null || e.NewElement == null)
+            // Any old element is detached; a change with no new element then returns.
+            if (e.NewElement == null)
             {
                 // Unsubscribe
                 Unbind(e.OldElement);
                 return;
             }
+            Unbind(e.OldElement);
 
             var numberOfCol = GetNumOfColumns(e.NewElement);
 
@@ -57,8 +57,8 @@ namespace XLabs.Forms.Controls
                 collectionView.SetNumColumns(numberOfCol);
                 collectionView.SetPadding(Convert.ToInt32(Element.Padding.Left), Convert.ToInt32(Element.Padding.Top), Convert.ToInt32(Element.Padding.Right), Convert.ToInt32(Element.Padding.Bottom));
                 collectionView.SetBackgroundColor(Element.BackgroundColor.ToAndroid());
-                collectionView.SetHorizontalSpacing(Convert.ToInt32(Element.RowSpacing));
-                collectionView.SetVerticalSpacing(Convert.ToInt32(Element.ColumnSpacing));
+                collectionView.SetHorizontalSpacing(Convert.ToInt32(Element.ColumnSpacing));
+                collectionView.SetVerticalSpacing(Convert.ToInt32(Element.RowSpacing));
 
                 // The same adapter instance is reused for the life of the renderer.
                 collectionView.Adapter = DataSource;
@@ -187,7 +187,7 @@ namespace XLabs.Forms.Controls
 
                 textView = new TextView((Activity)Context);
                 textView.Gravity = GravityFlags.Center;
-                textView.Text = item.GetImageText();
+                textView.Text = item?.GetImageText();
                 linearLayout.AddView(textView);
             }
             else
@@ -342,6 +342,7 @@ namespace XLabs.Forms.Controls
                 // RGB_565 uses 2 bytes per pixel instead of 4, halving bitmap memory.
                 options.InPreferredConfig = Bitmap.Config.Rgb565;
                 options.InJustDecodeBounds = true;
+                BitmapFactory.DecodeFile(imagePath, options);
 
                 options.InSampleSize = calculateInSampleSize(options, Convert.ToInt32(reqWidth), Convert.ToInt32(reqHeight));
                 options.InJustDecodeBounds = false;
