@@ -10,7 +10,7 @@ using Xunit;
 namespace IxvoLor.Tests.App
 {
     /// <summary>
-    /// The terminal's update (J20, J27) and a sale's order (J1-J12, J17) against the web services
+    /// The terminal's update and a sale's order against the web services
     /// stand-in, through App.Initializer as the app holds it.
     /// </summary>
     [Collection(AppHostCollection.Name)]

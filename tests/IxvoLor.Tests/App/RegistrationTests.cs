@@ -7,7 +7,7 @@ using Xunit;
 namespace IxvoLor.Tests.App
 {
     /// <summary>
-    /// The registration wizard (J30): the way to register the device chooses, its steps, and the
+    /// The registration wizard: the way to register the device chooses, its steps, and the
     /// state kept between them.
     /// </summary>
     [Collection(AppHostCollection.Name)]

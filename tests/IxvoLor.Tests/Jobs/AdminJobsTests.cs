@@ -16,7 +16,7 @@ namespace IxvoLor.Tests.Jobs
     public class AdminJobsTests : PageTests
     {
         /// <summary>
-        /// J21–J23: the merchant password on the home page's Administration opens the settings as
+        /// The merchant password on the home page's Administration opens the settings as
         /// administrator; the information shows the postpaid billing with its invoices, and a
         /// start date picked three weeks back lists the invoice of that range.
         /// </summary>
@@ -54,7 +54,7 @@ namespace IxvoLor.Tests.Jobs
         });
 
         /// <summary>
-        /// J24: today's sales report from the web services, printed on the register's printer.
+        /// Today's sales report from the web services, printed on the register's printer.
         /// </summary>
         [Fact]
         public void TodaysSalesReportPrintsOnTheNativePrinter() => PageHost.Run(app =>
@@ -70,7 +70,7 @@ namespace IxvoLor.Tests.Jobs
         });
 
         /// <summary>
-        /// J25 and J21: a cashier added on the keypads logs in to a cashier's administration; once
+        /// A cashier added on the keypads logs in to a cashier's administration; once
         /// removed, the number is refused as a cashier.
         /// </summary>
         [Fact]
@@ -106,7 +106,7 @@ namespace IxvoLor.Tests.Jobs
         });
 
         /// <summary>
-        /// J28 and J29: with sales tax applied, the tax button opens the rate keypad, and Done stores
+        /// With sales tax applied, the tax button opens the rate keypad, and Done stores
         /// the new rate on the merchant, shown back on the settings.
         /// </summary>
         [Fact]
@@ -144,7 +144,7 @@ namespace IxvoLor.Tests.Jobs
     }
 
     /// <summary>
-    /// J13, J14 and J18 on the register, through the device program: pending orders removed or paid
+    /// On the register, through the device program: pending orders removed or paid
     /// on the register and released, and a sale paid on the register's own order screen, released
     /// by its payment-processed broadcast.
     /// </summary>
@@ -178,7 +178,7 @@ namespace IxvoLor.Tests.Jobs
             Assert.Contains("Your order has been successfully completed.", screen);
             Assert.Single(Receipts(), l => l.StartsWith("ORDER: "));
 
-            // J18: on a till, the register's payment of its order releases the prepaid item.
+            // On a till, the register's payment of its order releases the prepaid item.
             screen = device.Run("--reset --register till", Sale(7) + "answer ok\nshow\nquit");
             Assert.True(Receipts().Count(l => l.StartsWith("ORDER: ")) == 1, screen);
             Assert.DoesNotContain("Shopping Cart", screen);

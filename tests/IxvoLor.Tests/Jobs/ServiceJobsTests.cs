@@ -13,7 +13,7 @@ namespace IxvoLor.Tests.Jobs
     public class ServiceJobsTests : PageTests
     {
         /// <summary>
-        /// J8 and J9: a transponder looked up on its keypad is replenished with the chosen amount
+        /// A transponder looked up on its keypad is replenished with the chosen amount
         /// plus the product's fee; documents looked up by number and plate are all paid with one
         /// fee per document. The order page asks what the toll page showed.
         /// </summary>
@@ -49,7 +49,7 @@ namespace IxvoLor.Tests.Jobs
         }
 
         /// <summary>
-        /// J12: the plans found for a phone and ZIP are listed, and the plan chosen is sold to that
+        /// The plans found for a phone and ZIP are listed, and the plan chosen is sold to that
         /// phone without typing it again.
         /// </summary>
         [Fact]
@@ -108,7 +108,7 @@ namespace IxvoLor.Tests.Jobs
     }
 
     /// <summary>
-    /// J10, J11 and J15 through the device program: a bill paid on a plain device, its slip sent
+    /// Through the device program: a bill paid on a plain device, its slip sent
     /// to the customer by text message; a SIM activated on the register with the customer's number
     /// ported from the carrier picked, paid there, and its receipt e-mailed.
     /// </summary>

@@ -18,7 +18,7 @@ namespace IxvoLor.Tests.Jobs
     public class SetupJobsTests : PageTests
     {
         /// <summary>
-        /// J30 on a plain terminal: the review step refuses until the terms are accepted, then
+        /// On a plain terminal: the review step refuses until the terms are accepted, then
         /// registers the account as a new lead on the web services and marks the terminal
         /// registered, back on the home page.
         /// </summary>
@@ -68,7 +68,7 @@ namespace IxvoLor.Tests.Jobs
         });
 
         /// <summary>
-        /// J30, the last step of the two-step bank check: a debited amount the bank check did not
+        /// The last step of the two-step bank check: a debited amount the bank check did not
         /// take costs one of the tries, and with none left the page refuses before asking.
         /// </summary>
         [Fact]
@@ -110,7 +110,7 @@ namespace IxvoLor.Tests.Jobs
         });
 
         /// <summary>
-        /// J33: the home page's language button rebuilds it in Spanish, and the other one back in
+        /// The home page's language button rebuilds it in Spanish, and the other one back in
         /// English.
         /// </summary>
         [Fact]

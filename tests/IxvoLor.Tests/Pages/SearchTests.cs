@@ -8,7 +8,7 @@ namespace IxvoLor.Tests.Pages
     using App = IxvoLor.App;
 
     /// <summary>
-    /// The product search (J7) and the choice of a destination country (J3) over the terminal's
+    /// The product search and the choice of a destination country over the terminal's
     /// data: the groups they list, what typing leaves, and the page a tap opens.
     /// </summary>
     public class SearchTests : PageTests

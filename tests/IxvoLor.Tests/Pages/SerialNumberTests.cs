@@ -9,7 +9,7 @@ namespace IxvoLor.Tests.Pages
     public class SerialNumberTests : PageTests
     {
         /// <summary>
-        /// J34: on a terminal whose device gives no identifier, the home page offers the serial
+        /// On a terminal whose device gives no identifier, the home page offers the serial
         /// number entry; the number typed there becomes the terminal's, kept with the merchant.
         /// </summary>
         [Fact]
