@@ -7,7 +7,7 @@ trap 'rm -f "$log"' EXIT
 dotnet build IxvoLor.sln
 # The C# tests: bindings and their devices, the app, its Android head, its pages, the device program.
 dotnet test tests/IxvoLor.Tests/IxvoLor.Tests.csproj --no-build | tee -a "$log"
-# The VB back office: its xunit tests (net48) under mono; they start 003_IxvoLor/src/Prepaid/start.sh themselves.
+# The VB back office: its xunit tests (net48) under mono; they start IxvoLor/src/Prepaid/start.sh themselves.
 mono "$(dotnet nuget locals global-packages --list | sed 's/^global-packages: //')xunit.runner.console/2.9.3/tools/net48/xunit.console.exe" tests/Prepaid.Tests/bin/Debug/net48/Prepaid.Tests.dll | tee -a "$log"
 # One closing line for both runners.
 python3 - "$log" <<'PY'

@@ -1,5 +1,5 @@
 ''' <summary>
-''' Runs 003_IxvoLor/src/Prepaid/start.sh for the tests: waits for the address it prints, and at the
+''' Runs IxvoLor/src/Prepaid/start.sh for the tests: waits for the address it prints, and at the
 ''' end sends it SIGTERM so that it stops MariaDB, fastcgi-mono-server4 and nginx.
 ''' </summary>
 Public Class SiteFixture
@@ -11,10 +11,10 @@ Public Class SiteFixture
 
     Public Sub New()
         Dim dir As New IO.DirectoryInfo(AppDomain.CurrentDomain.BaseDirectory)
-        Do Until IO.File.Exists(IO.Path.Combine(dir.FullName, "003_IxvoLor/src/Prepaid/start.sh"))
+        Do Until IO.File.Exists(IO.Path.Combine(dir.FullName, "IxvoLor/src/Prepaid/start.sh"))
             dir = dir.Parent
         Loop
-        Dim info As New Diagnostics.ProcessStartInfo("bash", """" & IO.Path.Combine(dir.FullName, "003_IxvoLor/src/Prepaid/start.sh") & """")
+        Dim info As New Diagnostics.ProcessStartInfo("bash", """" & IO.Path.Combine(dir.FullName, "IxvoLor/src/Prepaid/start.sh") & """")
         info.UseShellExecute = False
         info.RedirectStandardOutput = True
         info.RedirectStandardError = True
