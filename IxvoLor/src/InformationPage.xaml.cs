@@ -59,8 +59,7 @@ namespace IxvoLor
         public async void GetMerchantBillingInfo()
         {
             var merchantBillingInfoService = new MerchantBilling();
-            var response = await merchantBillingInfoService.GetMerchantBillingInfo();
-            var merchantBillingInfo = response;
+            var merchantBillingInfo = await merchantBillingInfoService.GetMerchantBillingInfo();
             var data = merchantBillingInfo?.Data;
 
             if (merchantBillingInfo?.Status != 200)

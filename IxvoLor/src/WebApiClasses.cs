@@ -75,8 +75,7 @@ namespace IxvoLor
             // Demo mode returns sample data without touching the network.
             if (App.Initializer.Preferences.Get(Preference.DemoMode, false))
             {
-                var result = await DemoMerchantBilling.GetMerchantBillingInfo();
-                return result;
+                return await DemoMerchantBilling.GetMerchantBillingInfo();
             }
             MerchantBillingInfoResponse merchantBillingInfo = null;
             try
@@ -115,8 +114,7 @@ namespace IxvoLor
         {
             if (App.Initializer.Preferences.Get(Preference.DemoMode, false))
             {
-                var result = await DemoMerchantBilling.GetMerchantInvoices();
-                return result;
+                return await DemoMerchantBilling.GetMerchantInvoices();
             }
             MerchantInvoicesResponse merchantInvoices = null;
             try
@@ -161,8 +159,7 @@ namespace IxvoLor
         {
             if (App.Initializer.Preferences.Get(Preference.DemoMode, false))
             {
-                var result = await DemoMerchantBilling.GetMerchantInvoiceDetails();
-                return result;
+                return await DemoMerchantBilling.GetMerchantInvoiceDetails();
             }
             MerchantInvoicesResponse merchantInvoices = null;
             try

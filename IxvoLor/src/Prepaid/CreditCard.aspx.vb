@@ -236,8 +236,7 @@ Public Class CreditCard
             ' is chosen; it stops the bind.
             If myStr1 Is Nothing OrElse myStr1 = "xxx" Then Exit Sub
 
-            Dim myStr As String = myStr1
-            myBindData(myStr, DataGrid2)
+            myBindData(myStr1, DataGrid2)
         Else
             Panel5.Visible = True
             Panel6.Visible = False
@@ -246,8 +245,7 @@ Public Class CreditCard
 
             If myStr1 Is Nothing OrElse myStr1 = "xxx" Then Exit Sub
 
-            Dim myStr As String = myStr1
-            myBindData(myStr, DataGrid1)
+            myBindData(myStr1, DataGrid1)
         End If
 
     End Sub
