@@ -489,9 +489,19 @@ namespace IxvoLor
 
 		private void UpdateNextText()
 		{
+			this.buttonNext.Text = (this._activeField == DataField.Amount && !this.NeedsExtraDetails()) ? "Pay Bill" : this._nextText;
+		}
+
+		/// <summary>
+		/// Any extra requirement sends the order to BPExtraDetails; otherwise it goes straight to
+		/// PlaceOrderPage.
+		/// </summary>
+		private bool NeedsExtraDetails()
+		{
+			// The sender name is only needed when the biller requires it and the amount
+			// reaches its threshold.
 			bool flag = this._billerDetails.SenderNameRequired && this._parsedAmount >= this._billerDetails.SenderNameAmountRequired;
-			bool extra = this._billerDetails.FormFlag || this._billerDetails.CustomerNameRequired || flag || this._billerDetails.SenderAddressRequired;
-			this.buttonNext.Text = (this._activeField == DataField.Amount && !extra) ? "Pay Bill" : this._nextText;
+			return this._billerDetails.FormFlag || this._billerDetails.CustomerNameRequired || flag || this._billerDetails.SenderAddressRequired;
 		}
 
 		private bool IsFieldEmpty()
@@ -594,12 +604,7 @@ namespace IxvoLor
 					ProductMainCode = this._billerDetails.ShortName,
 					VendorId = this._billerDetails.LongName
 				};
-				// The sender name is only needed when the biller requires it and the amount
-				// reaches its threshold.
-				bool flag = this._billerDetails.SenderNameRequired && this._parsedAmount >= this._billerDetails.SenderNameAmountRequired;
-				// Any extra requirement sends the order to BPExtraDetails; otherwise it goes
-				// straight to PlaceOrderPage.
-				if (this._billerDetails.FormFlag || this._billerDetails.CustomerNameRequired || flag || this._billerDetails.SenderAddressRequired)
+				if (this.NeedsExtraDetails())
 				{
 					Xamarin.Forms.Application.Current.MainPage = new BPExtraDetails(this._billerDetails, this._timer, this._orderRequest);
 				}

@@ -29,17 +29,8 @@ namespace IxvoLor
                 try
                 {
                     client.Headers.Add(HttpRequestHeader.ContentType, "application/json");
-                    string responseJson = null;
 
-                    client.UploadStringCompleted += (object sender, UploadStringCompletedEventArgs e) =>
-                    {
-                        if (e.Error == null)
-                        {
-                            responseJson = e.Result;
-                        }
-                    };
-
-                    await client.UploadStringTaskAsync(new Uri("http://api.prepaid-backend.example/api/ReceiptServices/SendEmail"), "POST",
+                    string responseJson = await client.UploadStringTaskAsync(new Uri("http://api.prepaid-backend.example/api/ReceiptServices/SendEmail"), "POST",
                         JsonConvert.SerializeObject(new EmailRequest
                         {
                             Body = WebUtility.UrlEncode(body),

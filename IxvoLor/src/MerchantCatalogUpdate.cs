@@ -26,19 +26,11 @@ namespace IxvoLor
                 using (var client = new GZipWebClient())
                 {
                     client.Headers.Add(HttpRequestHeader.ContentType, "application/json");
-                    // This handler keeps the body, which stays null when the request reports an
-                    // error.
-                    string responseJson = null;
-                    client.UploadStringCompleted += (sender, e) =>
-                    {
-                        if (e.Error == null)
-                            responseJson = e.Result;
-                    };
 
                     // TickCount counts milliseconds, so a start of 1000 and an end of 1350 log
                     // 350ms.
                     var start = Environment.TickCount;
-                    await client.UploadStringTaskAsync(new Uri("https://api.example/api/merchant/GetMerchantCatalog"), "POST",
+                    string responseJson = await client.UploadStringTaskAsync(new Uri("https://api.example/api/merchant/GetMerchantCatalog"), "POST",
                         JsonConvert.SerializeObject(new
                         {
                             serialNumber,

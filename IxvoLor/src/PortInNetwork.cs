@@ -36,27 +36,13 @@ namespace IxvoLor
                 try
                 {
                     client.Headers.Add(HttpRequestHeader.ContentType, "application/json");
-                    // The handler can replace the list with null when the response body is JSON
-                    // null.
-                    client.UploadStringCompleted += (sender, e) =>
-                    {
-                        if (e.Error == null) //All fine
-                        {
-                            try
-                            {
-                                portInCarriers = JsonConvert.DeserializeObject<List<CarrierService>>(e.Result);
-                            }
-                            catch (Exception)
-                            {
-                            }
-                        }
-                    };
                     var request = new PortInCarriersRequest
                     {
                         ProductMainCode = productMainCode
                     };
                     string json = JsonConvert.SerializeObject(request);
-                    await client.UploadStringTaskAsync(new Uri("https://bsapi.example/api/activationcenter/GetPortInCarriersByProductMainCode"), "POST", json);
+                    // The list becomes null when the response body is JSON null.
+                    portInCarriers = JsonConvert.DeserializeObject<List<CarrierService>>(await client.UploadStringTaskAsync(new Uri("https://bsapi.example/api/activationcenter/GetPortInCarriersByProductMainCode"), "POST", json));
                 }
                 catch (Exception ex)
                 {

@@ -32,20 +32,12 @@ namespace IxvoLor
 
                 using (var client = new GZipWebClient())
                 {
-                    byte[] responseData = null;
-                    client.DownloadDataCompleted += (sender, e) =>
-                    {
-                        if (e.Error == null)
-                        {
-                            responseData = e.Result;
-                        }
-                    };
 
 
                     int merchantId = this._merchantId;
                     
                     int time = System.Environment.TickCount;
-                    await client.DownloadDataTaskAsync(new Uri(string.Format("{0}/api/products?merchantId={1}&productType={2}", "http://update.example", merchantId, (int)productType)));
+                    byte[] responseData = await client.DownloadDataTaskAsync(new Uri(string.Format("{0}/api/products?merchantId={1}&productType={2}", "http://update.example", merchantId, (int)productType)));
                     products = JsonConvert.DeserializeObject<List<ProductResponse>>(Encoding.Default.GetString(responseData));
                     SanitizeCarriersName(products);
                     Xamarin.Forms.DependencyService.Get<ILog>().Info("(" + productType.ToString() + ")" + " Download Time: " + (System.Environment.TickCount - time).ToString() + "ms");
@@ -89,18 +81,10 @@ namespace IxvoLor
                 List<SalesIndexResponse> indexes = null;
                 using (var client = new System.Net.WebClient())
                 {
-                    byte[] responseData = null;
-                    client.DownloadDataCompleted += (sender, e) =>
-                    {
-                        if (e.Error == null)
-                        {
-                            responseData = e.Result;
-                        }
-                    };
 
 
                     int time = System.Environment.TickCount;
-                    await client.DownloadDataTaskAsync(new Uri(string.Format("{0}/api/merchants/IndexByMerchant/?merchantId={1}", "http://update.example", this._merchantId)));
+                    byte[] responseData = await client.DownloadDataTaskAsync(new Uri(string.Format("{0}/api/merchants/IndexByMerchant/?merchantId={1}", "http://update.example", this._merchantId)));
                     indexes = JsonConvert.DeserializeObject<List<SalesIndexResponse>>(Encoding.Default.GetString(responseData));
                     Xamarin.Forms.DependencyService.Get<ILog>().Info("Download Time: " + (System.Environment.TickCount - time).ToString() + "ms");
 
@@ -126,18 +110,10 @@ namespace IxvoLor
                 List<ProductGrouperResponse> groupers = null;
                 using (var client = new System.Net.WebClient())
                 {
-                    byte[] responseData = null;
-                    client.DownloadDataCompleted += (sender, e) =>
-                    {
-                        if (e.Error == null)
-                        {
-                            responseData = e.Result;
-                        }
-                    };
 
 
                     int time = System.Environment.TickCount;
-                    await client.DownloadDataTaskAsync(new Uri(string.Format("{0}/api/products/activegroupers/?merchantId={1}", "http://update.example", this._merchantId)));
+                    byte[] responseData = await client.DownloadDataTaskAsync(new Uri(string.Format("{0}/api/products/activegroupers/?merchantId={1}", "http://update.example", this._merchantId)));
                     groupers = JsonConvert.DeserializeObject<List<ProductGrouperResponse>>(Encoding.Default.GetString(responseData));
                     Xamarin.Forms.DependencyService.Get<ILog>().Info("Download Time: " + (System.Environment.TickCount - time).ToString() + "ms");
 

@@ -223,17 +223,7 @@ namespace IxvoLor
                     client.Headers.Add(HttpRequestHeader.Authorization, info);
                     client.Headers.Add(HttpRequestHeader.ContentType, "application/json");
 
-                    // A failed upload leaves the body null instead of throwing here; a body that
-                    // does not fit BaseResponse throws after the await and reaches the catch.
-                    string responseJson = null;
-                    client.UploadStringCompleted += (sender, e) =>
-                    {
-                        if (e.Error == null)
-                        {
-                            responseJson = e.Result;
-                        }
-                    };
-
+                    // A body that does not fit BaseResponse throws and reaches the catch.
                     var merchantInfo = JsonConvert.SerializeObject(new AuthorizeACHRequest
                     {
                         Account = new BankAccount
@@ -244,7 +234,7 @@ namespace IxvoLor
                         },
                         SerialNumber = App.Initializer.Merchant.SerialNumber
                     });
-                    await client.UploadStringTaskAsync(new System.Uri("https://merchant-api.example/api/Check/ValidateAccount"), "POST", merchantInfo);
+                    string responseJson = await client.UploadStringTaskAsync(new System.Uri("https://merchant-api.example/api/Check/ValidateAccount"), "POST", merchantInfo);
                     validationResult = JsonConvert.DeserializeObject<BaseResponse<bool>>(responseJson).Data;
                     return validationResult;
                 }
@@ -332,22 +322,13 @@ namespace IxvoLor
                     bool result = false;
 
                     client.Headers.Add(HttpRequestHeader.ContentType, "application/json");
-                    string responseJson = null;
-
-                    client.UploadStringCompleted += (sender, e) =>
-                    {
-                        if (e.Error == null)
-                        {
-                            responseJson = e.Result;
-                        }
-                    };
 
                     var accountInfo = JsonConvert.SerializeObject(new
                     {
                         TransactionId = transactionId,
                         DebitedAmount = debitedAmount
                     });
-                    await client.UploadStringTaskAsync(new System.Uri("https://billing-api.example/api/Check/CheckBilling"), "POST", accountInfo);
+                    string responseJson = await client.UploadStringTaskAsync(new System.Uri("https://billing-api.example/api/Check/CheckBilling"), "POST", accountInfo);
                     // bool.Parse accepts only "true" or "false", ignoring case and
                     // whitespace.
                     result = bool.Parse(responseJson);

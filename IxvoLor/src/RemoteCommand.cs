@@ -70,17 +70,8 @@ namespace IxvoLor
                 try
                 {
                     client.Headers.Add(HttpRequestHeader.ContentType, "application/json");
-                    string responseJson = null;
 
-                    client.UploadStringCompleted += (object sender, UploadStringCompletedEventArgs e) =>
-                    {
-                        if (e.Error == null)
-                        {
-                            responseJson = e.Result;
-                        }
-                    };
-
-                    await client.UploadStringTaskAsync(new Uri("http://api.prepaid-backend.example/api/orders/addorder"), "POST", JsonConvert.SerializeObject(_addOrderRequest));
+                    string responseJson = await client.UploadStringTaskAsync(new Uri("http://api.prepaid-backend.example/api/orders/addorder"), "POST", JsonConvert.SerializeObject(_addOrderRequest));
                     OrderResponse = JsonConvert.DeserializeObject<AddOrderResponse>(responseJson);
 
                     App.Initializer.UpdateDateTime = OrderResponse.UpdateNeeded.HasValue ? OrderResponse.UpdateNeeded.GetValueOrDefault() : App.Initializer.UpdateDateTime;
@@ -103,17 +94,9 @@ namespace IxvoLor
                 try
                 {
                     client.Headers.Add(HttpRequestHeader.ContentType, "application/json");
-                    string responseJson = null;
-                    client.UploadStringCompleted += (object sender, UploadStringCompletedEventArgs e) =>
-                    {
-                        if (e.Error == null)
-                        {
-                            responseJson = e.Result;
-                        }
-                    };
 
                     string json = JsonConvert.SerializeObject(_addSimOrderRequest);
-                    await client.UploadStringTaskAsync(new Uri("http://api.prepaid-backend.example/api/v2/orders/addactivatesimorder"), "POST", json);
+                    string responseJson = await client.UploadStringTaskAsync(new Uri("http://api.prepaid-backend.example/api/v2/orders/addactivatesimorder"), "POST", json);
                     OrderResponse = JsonConvert.DeserializeObject<AddOrderResponse>(responseJson);
 
                     App.Initializer.UpdateDateTime = OrderResponse.UpdateNeeded.HasValue ? OrderResponse.UpdateNeeded.GetValueOrDefault() : App.Initializer.UpdateDateTime;
@@ -137,17 +120,8 @@ namespace IxvoLor
                 try
                 {
                     client.Headers.Add(HttpRequestHeader.ContentType, "application/json");
-                    string responseJson = null;
 
-                    client.UploadStringCompleted += (object sender, UploadStringCompletedEventArgs e) =>
-                    {
-                        if (e.Error == null)
-                        {
-                            responseJson = e.Result;
-                        }
-                    };
-
-                    await client.UploadStringTaskAsync(new Uri("http://api.prepaid-backend.example/api/orders/executeorder"), "POST", JsonConvert.SerializeObject(_executeOrderRequest));
+                    string responseJson = await client.UploadStringTaskAsync(new Uri("http://api.prepaid-backend.example/api/orders/executeorder"), "POST", JsonConvert.SerializeObject(_executeOrderRequest));
                     OrderResponse = JsonConvert.DeserializeObject<ExecuteOrderResponse>(responseJson);
 
                     App.Initializer.UpdateDateTime = OrderResponse.UpdateNeeded.HasValue ? OrderResponse.UpdateNeeded.GetValueOrDefault() : App.Initializer.UpdateDateTime;
@@ -177,17 +151,8 @@ namespace IxvoLor
                     try
                     {
                         client.Headers.Add(HttpRequestHeader.ContentType, "application/json");
-                        string responseJson = null;
 
-                        client.UploadStringCompleted += (object sender, UploadStringCompletedEventArgs e) =>
-                        {
-                            if (e.Error == null)
-                            {
-                                responseJson = e.Result;
-                            }
-                        };
-
-                        await client.UploadStringTaskAsync(new Uri("http://api.prepaid-backend.example/api/Sales/GetPaxTerminalSales"),
+                        string responseJson = await client.UploadStringTaskAsync(new Uri("http://api.prepaid-backend.example/api/Sales/GetPaxTerminalSales"),
                                            "POST",
                                            JsonConvert.SerializeObject(_reportRequest));
                         OrderResponse = JsonConvert.DeserializeObject<CommandResponse>(responseJson);

@@ -31,25 +31,11 @@ namespace IxvoLor
                 using (var client = new WebClient())
                 {
                     client.Headers.Add(HttpRequestHeader.ContentType, "text/json");
-                    // The handler runs before the awaited task completes, so the property is set
-                    // by the time the await returns. On an error it is left unchanged and the
-                    // await throws, which leads to the catch.
-                    client.UploadStringCompleted += (sender, e) =>
-                    {
-                        if (e.Error == null)
-                        {
-                            try
-                            {
-                                PlansProductsResponse = JsonConvert.DeserializeObject<ComcastPlansProductsResponse>(e.Result);
-                            }
-                            catch (Exception ex)
-                            {
-                                PlansProductsResponse = new ComcastPlansProductsResponse { Status = -1, ErrorMessage = ex.Message };
-                            }
-                        }
-                    };
-                    await client.UploadStringTaskAsync(new Uri("https://bsapi.backoffice.example/api/comcast/GetPlansAvailable"), "POST",
+                    // On an error, or a body that is not a response, the property is left
+                    // unchanged and the catch sets it.
+                    string responseJson = await client.UploadStringTaskAsync(new Uri("https://bsapi.backoffice.example/api/comcast/GetPlansAvailable"), "POST",
                         JsonConvert.SerializeObject(request));
+                    PlansProductsResponse = JsonConvert.DeserializeObject<ComcastPlansProductsResponse>(responseJson);
                 }
             }
             catch (Exception ex)
@@ -83,15 +69,7 @@ namespace IxvoLor
                 using (var client = new WebClient())
                 {
                     client.Headers.Add(HttpRequestHeader.ContentType, "application/json");
-                    string responseJson = null;
-                    client.UploadStringCompleted += (sender, e) =>
-                    {
-                        if (e.Error == null)
-                        {
-                            responseJson = e.Result;
-                        }
-                    };
-                    await client.UploadStringTaskAsync(new Uri("https://bsapi.backoffice.example/api/merchant/GetMerchantFinancialInfo"), "POST",
+                    string responseJson = await client.UploadStringTaskAsync(new Uri("https://bsapi.backoffice.example/api/merchant/GetMerchantFinancialInfo"), "POST",
                         JsonConvert.SerializeObject(new
                         {
                             SerialNumber = App.Initializer.Merchant.SerialNumber,
@@ -122,17 +100,9 @@ namespace IxvoLor
                 using (var client = new WebClient())
                 {
                     client.Headers.Add(HttpRequestHeader.ContentType, "application/json");
-                    string responseJson = null;
-                    client.UploadStringCompleted += (sender, e) =>
-                    {
-                        if (e.Error == null)
-                        {
-                            responseJson = e.Result;
-                        }
-                    };
                     // The dates are serialized by Newtonsoft.Json in its default ISO 8601 form,
                     // with their DateTimeKind kept.
-                    await client.UploadStringTaskAsync(new Uri("https://bsapi.backoffice.example/api/merchant/GetMerchantInvoices"), "POST",
+                    string responseJson = await client.UploadStringTaskAsync(new Uri("https://bsapi.backoffice.example/api/merchant/GetMerchantInvoices"), "POST",
                         JsonConvert.SerializeObject(new
                         {
                             SerialNumber = App.Initializer.Merchant.SerialNumber,
@@ -167,15 +137,7 @@ namespace IxvoLor
                 using (var client = new WebClient())
                 {
                     client.Headers.Add(HttpRequestHeader.ContentType, "application/json");
-                    string responseJson = null;
-                    client.UploadStringCompleted += (sender, e) =>
-                    {
-                        if (e.Error == null)
-                        {
-                            responseJson = e.Result;
-                        }
-                    };
-                    await client.UploadStringTaskAsync(new Uri("https://bsapi.backoffice.example/api/merchant/GetMerchantInvoiceDetails"), "POST",
+                    string responseJson = await client.UploadStringTaskAsync(new Uri("https://bsapi.backoffice.example/api/merchant/GetMerchantInvoiceDetails"), "POST",
                         JsonConvert.SerializeObject(new
                         {
                             SerialNumber = App.Initializer.Merchant.SerialNumber,

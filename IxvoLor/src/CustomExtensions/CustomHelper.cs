@@ -150,8 +150,6 @@ namespace CustomExtensions
                     fs.Write(buffer, 0, length);
                     length = inputStream.Read(buffer, 0, 256);
                 }
-
-                fs.Close();
             }
             // Only the file name is returned, which may differ from the requested one when a
             // suffix was added.
@@ -165,11 +163,7 @@ namespace CustomExtensions
 
         public static void SetTag(this View view, object tag)
         {
-            lock (_tags)
-            {
-                _tags.Remove(view);
-                _tags.Add(view, tag);
-            }
+            _tags.AddOrUpdate(view, tag);
         }
 
         public static object GetTag(this View view)
