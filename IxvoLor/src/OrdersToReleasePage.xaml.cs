@@ -92,9 +92,8 @@ namespace IxvoLor
         public void ExecuteOrders()
         {
             App.Initializer.MainNavigation.PopTimeout();
-            // Only the first pending order is passed to PlaceOrderPage, along with a null second
-            // argument.
-            Application.Current.MainPage = new PlaceOrderPage(OrdersToRelease.First(), null);
+            // Every paid order is passed to PlaceOrderPage, which releases them in turn.
+            Application.Current.MainPage = new PlaceOrderPage(OrdersToRelease, null);
         }
 
         public void OnActivityResult(bool resultCode)

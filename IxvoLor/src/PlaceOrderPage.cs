@@ -169,13 +169,20 @@ namespace IxvoLor
                     return false;
                 } );
             }
-            else if (sender is PendingOrder)
+            else if (sender is List<PendingOrder>)
             {
-                var t = _sender as PendingOrder;
-                ProductName = t.ProductName; 
-
-                // Pending orders skip the confirmation and release the stored order ID right away.
-                ExecuteOrderCloverTerminalPlan(t.OrderId, "Processing " + ProductName + " order...");
+                // Pending orders skip the confirmation and release their stored order IDs right
+                // away, one after another, as the register's prepaid items are.
+                Device.BeginInvokeOnMainThread(async () =>
+                {
+                    StartingToExecuteOrders();
+                    foreach (var t in _sender as List<PendingOrder>)
+                    {
+                        ProductName = t.ProductName;
+                        labelInfoMessage.Text = "Processing " + ProductName + " order...";
+                        await ExecuteOrderNumber(t.OrderId);
+                    }
+                });
             }
             else if (sender is string && sender as string == "CLOVER")
             {
@@ -352,7 +359,7 @@ namespace IxvoLor
             App.Initializer.PlansZipCode = "";
             App.Initializer.PlansPhone = "";
 
-            if (_sender is PendingOrder)
+            if (_sender is List<PendingOrder>)
             {
                 ReturnToPendingOrdersPage();
             }

@@ -199,13 +199,6 @@ namespace DeviceHost
             });
         }
 
-        /// <summary>
-        /// An intent service stops by itself once it has handled its last intent.
-        /// </summary>
-        public void StopSelf(Service service)
-        {
-        }
-
         public ComponentName ResolveActivity(Intent intent)
         {
             var component = AppActivity(intent);

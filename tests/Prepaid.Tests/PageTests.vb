@@ -170,12 +170,10 @@ Public Class PageTests
     End Sub
 
     <Fact>
-    Public Sub VendorOkOnlyBuildsItsFilter()
+    Public Sub VendorReportListsTheChosenVendorsDocumentsOfTheChosenLevel()
         Dim b = OpenPage("Vendor.aspx")
-        b.Post("ListBox1", "3", "btnOK", "ตกลง")
-        Assert.Contains("<option selected=""selected"" value=""3"">Acme Cards Co.</option>", b.Html)
-        Assert.DoesNotContain("DataGrid1", b.Html)
-        Assert.DoesNotContain("alert(", b.Html)
+        Assert.Equal("วันที่|ผู้จำหน่าย|เลขที่เอกสาร|จำนวนเงิน|" & vbLf & "02 Apr 2024|Acme Cards Co.|RR6704/00016PO6703/00008|1,250.00|" & vbLf &
+            "||ยอดรวม|$1,250.00|", GridText(b.Post("ListBox1", "3", "ListBox2", "1", "btnOK", "ตกลง")))
     End Sub
 
     <Fact>

@@ -67,9 +67,6 @@ namespace IxvoLor.Droid
             {
                 Log.Error("PPM: Error ProcessPaymentService ", $"Executing OrderId {orderId} \n{ex.Message}");
             }
-
-            // This runs on success and after a caught error alike.
-            this.StopSelf();
         }
     }
 }

@@ -122,7 +122,7 @@ Public Class Vendor
 
     Private Sub btnOK_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnOK.Click
         pStrSQL = ChkData()
-
+        mBindData()
     End Sub
     Function ChkData() As String
 
@@ -146,7 +146,7 @@ Public Class Vendor
             ' A branch is entered only when at least one item is selected, so the trailing comma
             ' always exists to trim. For example, "3,7," becomes "3,7".
             str = " and vd.VendorID in (" & strVendor.Substring(0, strVendor.Length - 1) & _
-                ") and ProductLevelID in ( " & strProductLevel.Substring(0, strProductLevel.Length - 1) & ")"
+                ") and pl.ProductLevelID in ( " & strProductLevel.Substring(0, strProductLevel.Length - 1) & ")"
             Return str
         ElseIf Not Me.ListBox1.SelectedIndex = -1 And Me.ListBox2.SelectedIndex = -1 Then
             Dim str As String
@@ -168,7 +168,7 @@ Public Class Vendor
                     strProductLevel = strProductLevel & lItem.Value.ToString & ","
                 End If
             Next
-            str = " and ProductLevelID in ( " & strProductLevel.Substring(0, strProductLevel.Length - 1) & ")"
+            str = " and pl.ProductLevelID in ( " & strProductLevel.Substring(0, strProductLevel.Length - 1) & ")"
             Return str
         ElseIf Me.ListBox1.SelectedIndex = -1 And Me.ListBox2.SelectedIndex = -1 Then
             Dim str As String
@@ -219,9 +219,11 @@ Public Class Vendor
 
     Sub mBindData()
         ' ChkTextBox returns the marker "xxx" when a typed date fails IsDate. Any other result is
-        ' taken as the filter text.
+        ' the filter text, which follows the purchase documents' Select and its Where.
         If ChkTextBox() <> "xxx" Then
-            pStrSQL = ChkTextBox()
+            pStrSQL = "Select vd.VendorName,dt.DocumentTypeHeader,doc.DocumentMonth,doc.DocumentYear,doc.DocumentNumber,DATE_FORMAT(doc.DocumentDate,'%d %b %Y')as DocumentDate, " & _
+                "FORMAT(SUM(((dd.ProductAmount*dd.ProductPricePerUnit)-dd.ProductDiscount)),2) as Price,pt.YearSetting,doc.DocumentIDRef " & _
+                "From ProductLevel pl,Document doc,Vendors vd,DocDetail dd,DocumentType dt,Property pt,VendorGroup vg Where pl.IsInv = 1 and doc.DocumentTypeID = 2" & ChkTextBox()
         Else
             DisplayAlert("ป้อนวันที่ผิด")
             Exit Sub

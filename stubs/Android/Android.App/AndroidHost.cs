@@ -21,9 +21,6 @@ namespace Android.App
 		/// <summary>Activity.Finish: activity.ResultCode and ResultData hold what SetResult set.</summary>
 		void Finish (Activity activity);
 
-		/// <summary>Service.StopSelf.</summary>
-		void StopSelf (Service service);
-
 		/// <summary>The activity that would take the intent, or null.</summary>
 		ComponentName ResolveActivity (Intent intent);
 
@@ -51,7 +48,6 @@ namespace Android.App
 		public List<(Context From, Intent Intent, int RequestCode)> StartedActivities { get; } = new List<(Context, Intent, int)> ();
 		public List<Intent> StartedServices { get; } = new List<Intent> ();
 		public List<Activity> Finished { get; } = new List<Activity> ();
-		public List<Service> StoppedServices { get; } = new List<Service> ();
 		public List<(AlarmType Type, long TriggerAtMillis, PendingIntent Operation)> Alarms { get; } = new List<(AlarmType, long, PendingIntent)> ();
 		public List<int> KilledProcesses { get; } = new List<int> ();
 
@@ -72,12 +68,6 @@ namespace Android.App
 		{
 			lock (Finished)
 				Finished.Add (activity);
-		}
-
-		public virtual void StopSelf (Service service)
-		{
-			lock (StoppedServices)
-				StoppedServices.Add (service);
 		}
 
 		public virtual ComponentName ResolveActivity (Intent intent) => intent.Component;

@@ -18,8 +18,6 @@ namespace Android.App
 		{
 		}
 
-		public void StopSelf () => AndroidHost.Current.StopSelf (this);
-
 		public void PerformCreate () => OnCreate ();
 
 		public void PerformDestroy () => OnDestroy ();

@@ -205,15 +205,14 @@ namespace IxvoLor.Tests.Droid
             Register.Current.Pay(prepaid, 2000);
             var other = clover.PlaceProductInOrder(new OrderProduct { ProductName = "Soda", ProductCode = "SODA", Price = 2m });
 
-            var service = Paid(prepaid);
+            Paid(prepaid);
             var started = host.LastStarted;
             Assert.Equal(typeof(MainActivity), started.Component.Type);
             Assert.Equal(("CLOVER", prepaid), (started.Action, started.GetStringExtra("PREPAID_ORDER_ID")));
             Assert.Equal(ActivityFlags.NewTask | ActivityFlags.ExcludeFromRecents, started.Flags);
-            Assert.Same(service, host.StoppedServices.Last());
 
             var count = host.StartedActivities.Count;
-            Assert.Same(Paid(other), host.StoppedServices.Last());
+            Paid(other);
             Assert.Equal(count, host.StartedActivities.Count);
         }
 

@@ -145,8 +145,8 @@ namespace IxvoLor.Tests.Jobs
 
     /// <summary>
     /// On the register, through the device program: pending orders removed or paid
-    /// on the register and released, and a sale paid on the register's own order screen, released
-    /// by its payment-processed broadcast.
+    /// on the register and released, one or several at once, and a sale paid on the register's
+    /// own order screen, released by its payment-processed broadcast.
     /// </summary>
     public class RegisterReleaseTests : IClassFixture<StartedDevice>
     {
@@ -177,6 +177,10 @@ namespace IxvoLor.Tests.Jobs
             Assert.Single(pending.Substring(0, pending.IndexOf("> pick 4", StringComparison.Ordinal)).Split('\n'), l => l.Contains("[item] ATT PREPAID REFILL"));
             Assert.Contains("Your order has been successfully completed.", screen);
             Assert.Single(Receipts(), l => l.StartsWith("ORDER: "));
+
+            // Two orders selected together and paid at once are both released.
+            device.Run("--reset --register terminal", Sale(8) + "answer cancel\ntap 3\n" + Sale(8) + "answer cancel\ntap 3\ntap 5\ntap 3\ntap 3\ntap 11\ntap 13\nanswer ok\nquit");
+            Assert.Equal(2, Receipts().Count(l => l.StartsWith("ORDER: ")));
 
             // On a till, the register's payment of its order releases the prepaid item.
             screen = device.Run("--reset --register till", Sale(7) + "answer ok\nshow\nquit");
