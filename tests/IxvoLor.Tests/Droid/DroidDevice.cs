@@ -23,12 +23,11 @@ namespace IxvoLor.Tests.Droid
         public static AppHostFixture.Host Start() => AppHostFixture.Start();
 
         /// <summary>The service a started intent names, made and run as Android runs an IntentService.</summary>
-        public static IntentService Run(Intent started)
+        public static void Run(Intent started)
         {
             var service = (IntentService)Activator.CreateInstance(started.Component.Type);
             service.PerformCreate();
             service.PerformHandleIntent(started);
-            return service;
         }
 
         /// <summary>Pays the register's last order if it is open, so the next product starts an order of its own.</summary>

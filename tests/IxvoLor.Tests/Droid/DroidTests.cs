@@ -216,12 +216,12 @@ namespace IxvoLor.Tests.Droid
             Assert.Equal(count, host.StartedActivities.Count);
         }
 
-        IntentService Paid(string orderId)
+        void Paid(string orderId)
         {
             var broadcast = new Intent(Intents.ACTION_PAYMENT_PROCESSED);
             broadcast.PutExtra(Intents.EXTRA_CLOVER_ORDER_ID, orderId);
             new MainBroadcastReceiver().OnReceive(AppContext, broadcast);
-            return DroidDevice.Run(host.StartedServices.Last());
+            DroidDevice.Run(host.StartedServices.Last());
         }
 
         [Fact]
